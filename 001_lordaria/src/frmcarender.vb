@@ -4,7 +4,7 @@ Imports System.Drawing.Text
 Public Class frmcarender
     Private m_calender As Clscalender
     '印刷用
-    Private ReadOnly m_taltelix As TALTELIX.TalteLix = New TalteLix
+    Private ReadOnly m_taltelix As TALTELIX.TalteLix = New TALTELIX.TalteLix
 
     Private m_prnname As String '現在のプリンター名
     Private m_version As String = ""
@@ -61,9 +61,9 @@ Public Class frmcarender
         m_calender.RokuyouOut = chkrokuyou.Checked
 
         If chkorient.Checked Then
-            m_calender.PaperOrient = TalteLix.taoPaperOrient.ePortrait
+            m_calender.PaperOrient = TALTELIX.TalteLix.taoPaperOrient.ePortrait
         Else
-            m_calender.PaperOrient = TalteLix.taoPaperOrient.eLandscape
+            m_calender.PaperOrient = TALTELIX.TalteLix.taoPaperOrient.eLandscape
         End If
 
 

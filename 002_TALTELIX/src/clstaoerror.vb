@@ -2,7 +2,7 @@
 ''' Collects ordinary and fatal messages separately as CrLf-ended lines until ErrorShow displays
 ''' them.
 ''' </summary>
-Friend Class clstaoerror
+Partial Friend Class clstaoerror
     Private m_errmsg As String
     Private m_fatalerr As String
 

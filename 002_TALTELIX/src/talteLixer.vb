@@ -5,7 +5,7 @@ Imports TALTELIX.mdlTalteLix
 Imports TALTELIX.talteLixer
 Imports System.ComponentModel
 
-Friend Class talteLixer
+Partial Friend Class talteLixer
 
     Private Const PHYSICALOFFSETX As Int32 = 112
     Private Const PHYSICALOFFSETY As Int32 = 113
