@@ -1106,6 +1106,16 @@ Module CADFUNC
 
     End Function
 
+    ''' <summary>
+    ''' The same as the 7-argument form; kaku receives its result (the LP_ code).
+    ''' </summary>
+    Public Function LineAndPoint(ByVal X1 As Single, ByVal Y1 As Single, ByVal X2 As Single, ByVal Y2 As Single,
+                                 ByVal PointX As Single, ByVal PointY As Single,
+                                 ByRef PointPara As Single, ByRef kaku As Short) As Short
+        kaku = LineAndPoint(X1, Y1, X2, Y2, PointX, PointY, PointPara)
+        Return kaku
+    End Function
+
     Public Function Line2Angle(ByVal LX1 As Single,
                                ByVal LY1 As Single,
                                ByVal LX2 As Single,

@@ -5,6 +5,9 @@ Imports taoMyLibrary.LetterString
 Module mdlTalteLix
 
     Public g_prnCancel As Integer
+    Public g_paper As PaperSize          ' the paper the style editor works on
+    Public g_outprnname As String        ' output printer checked by taoPreviewData
+    Public g_emprnname As String         ' EM printer of the style
 
     Public Structure PrintMargin
         Dim Top As Single
