@@ -79,6 +79,17 @@ Public Class ClsFont
 
     End Function
 
+    ''' <summary>
+    ''' フォント情報の文字列を作る (Para2Font が読む形)
+    ''' </summary>
+    ''' <param name="familyName">     フォント名</param>
+    ''' <param name="fontSize">     フォントサイズ</param>
+    ''' <param name="fontStyle">     フォントスタイル</param>
+    ''' <returns>''fontdata'''*'名前'*'サイズ'*'スタイル</returns>
+    Public Function FontData(ByVal familyName As String, ByVal fontSize As Single, ByVal fontStyle As FontStyle) As String
+        Return Join({"''fontdata''", familyName, fontSize.ToString, fontStyle.ToString}, "'*'")
+    End Function
+
     Private Function pfParaFontIndex(ByVal para_sArray() As String) As Integer
 
         Return taltelixcommon.pfParaStringDataIndex(para_sArray, "''fontdata''")

@@ -655,7 +655,7 @@ Class TaoOut
         Dim state As Drawing2D.GraphicsState = grfx.Save()
         grfx.TranslateTransform(rect.X, rect.Y)
         grfx.RotateTransform(Angle)
-        grfx.FillRectangle(brs, rect)
+        grfx.FillRectangle(brs, 0, 0, rect.Width, rect.Height)
         grfx.Restore(state)
 
 

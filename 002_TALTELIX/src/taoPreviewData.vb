@@ -72,8 +72,19 @@ Public Class taoPreviewData
         m_docname = DocumentName                    ' 印刷データ名
         ' VB string comparison treats Nothing as equal to "", so both get the default name.
         If m_docname = "" Then m_docname = "印刷TALTELIX"
+        m_prndoc.DocumentName = m_docname
+        StartInit(DocumentName, papername, paperorient, 0)
+        m_prndoc.DefaultPageSettings.Landscape = (m_orient = TaoPaperOrient.Landscape)
         Return 0
     End Function
+    ''' <summary>
+    ''' The document StartDoc prepared for the printer, with its name and orientation.
+    ''' </summary>
+    Friend ReadOnly Property PrintDocument As Printing.PrintDocument
+        Get
+            Return m_prndoc
+        End Get
+    End Property
     ''' <summary>
     ''' 呼び出し側から PaperName と PaperOrient をセットする
     ''' </summary>

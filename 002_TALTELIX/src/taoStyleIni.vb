@@ -827,7 +827,7 @@ Friend Class taoStyleIni
         StyleData2Control(styledata)
     End Sub
     Private Sub cmdFileOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFileOpen.Click
-        Dim fname As String = StyleFileOpen(CStr(chkNewFile.Checked), False)
+        Dim fname As String = StyleFileOpen(m_dir, chkNewFile.Checked)
         Me.txtFileName.Text = cfile.RelativeFileName(m_dir, fname)
         Exit Sub
     End Sub
