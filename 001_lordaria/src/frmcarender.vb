@@ -51,9 +51,7 @@ Public Class frmcarender
         Dim yy As Short = CDec(NumYear.Value)
 
         '年と月を取得する
-        If chkraw.Checked Then
-            m_calender.CheckRaw = True
-        End If
+        m_calender.CheckRaw = chkraw.Checked
         ' A month value of 0 means only the year calendar is printed.
         Dim m1 As Integer = NumMonth1.Value
         Dim m2 As Integer = NumMonth2.Value

@@ -1,0 +1,20 @@
+Namespace My
+    ''' <summary>
+    ''' The program's start: frmcarender is the main form, and the program ends when it closes.
+    ''' </summary>
+    Partial Friend Class MyApplication
+        <Global.System.Diagnostics.DebuggerStepThrough()>
+        Public Sub New()
+            MyBase.New(Global.Microsoft.VisualBasic.ApplicationServices.AuthenticationMode.Windows)
+            Me.IsSingleInstance = False
+            Me.EnableVisualStyles = True
+            Me.SaveMySettingsOnExit = False
+            Me.ShutdownStyle = Global.Microsoft.VisualBasic.ApplicationServices.ShutdownMode.AfterMainFormCloses
+        End Sub
+
+        <Global.System.Diagnostics.DebuggerStepThrough()>
+        Protected Overrides Sub OnCreateMainForm()
+            Me.MainForm = Global.lordaria.frmcarender
+        End Sub
+    End Class
+End Namespace
