@@ -542,6 +542,45 @@ Partial Class taoBlockData
     End Sub
 
 
+    ''' <summary>
+    ''' A picked block shows its records (one a line, fields by commas) and its picture; m_rect
+    ''' and m_blocksize take the area its drawing covers.
+    ''' </summary>
+    Private Sub cmbBlock_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbBlock.SelectedIndexChanged, cmbFileBlock.SelectedIndexChanged
+        Dim block As String = CType(sender, ComboBox).Text
+        If sender Is cmbFileBlock Then block = m_taoFile.Relative2AbsolutePath(m_mymath, Trim(txtFileName.Text)) & "#" & block
+        Dim records() As String = m_talteLix.BlockRecords(block)
+        If records.Length = 0 Then Exit Sub
+        txtBlockData.Text = String.Join(vbCrLf, records).Replace(PARA_SEP, ",")
+        Dim bm As New Bitmap(Math.Max(PictureBox1.Width, 1), Math.Max(PictureBox1.Height, 1))
+        Dim mm As Single
+        Using g As Graphics = Graphics.FromImage(bm)
+            g.Clear(Color.White)
+            g.PageUnit = GraphicsUnit.Millimeter
+            mm = 25.4F / g.DpiX
+            m_talteLix.BlockDraw(g, records)
+        End Using
+        PictureBox1.Image = bm
+        m_rect = InkBounds(bm)
+        m_blocksize = New RectangleF(m_rect.X * mm, m_rect.Y * mm, m_rect.Width * mm, m_rect.Height * mm)
+    End Sub
+
+    ''' <summary>
+    ''' The smallest rectangle holding every pixel that is not white (all of the bitmap when none).
+    ''' </summary>
+    Private Function InkBounds(ByVal bm As Bitmap) As Rectangle
+        Dim x1 As Integer = bm.Width, y1 As Integer = bm.Height, x2 As Integer = -1, y2 As Integer = -1
+        For y As Integer = 0 To bm.Height - 1
+            For x As Integer = 0 To bm.Width - 1
+                If bm.GetPixel(x, y).ToArgb() <> Color.White.ToArgb() Then
+                    x1 = Math.Min(x1, x) : y1 = Math.Min(y1, y) : x2 = Math.Max(x2, x) : y2 = Math.Max(y2, y)
+                End If
+            Next
+        Next
+        If x2 < 0 Then Return New Rectangle(0, 0, bm.Width, bm.Height)
+        Return Rectangle.FromLTRB(x1, y1, x2 + 1, y2 + 1)
+    End Function
+
     Private Sub taoBlockData_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         TalteLixMain.FontSizeChange(Me)

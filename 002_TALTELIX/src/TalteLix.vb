@@ -321,18 +321,27 @@ Public Class TalteLix
     End Function
 
     ''' <summary>
-    ''' The records of a page sheet: "file#block" from a block file, else a document block.
+    ''' The records of a block: "file#block" from a block file (its lines joined by Chr(4), their
+    ''' fields by Chr(5) or ChrW(1)), else a document block.
     ''' </summary>
-    Private Function BlockRecords(ByVal Sheet As String) As String()
-        If Sheet = "" Then Return New String() {}
-        Dim chno As Integer = Sheet.LastIndexOf("#")
-        If chno <= 0 Then Return If(TryCast(m_blockhash(Sheet), String()), New String() {})
-        Dim file As String = Sheet.Substring(0, chno)
-        Dim block As String = Sheet.Substring(chno + 1)
+    Friend Function BlockRecords(ByVal Block As String) As String()
+        If Block = "" Then Return New String() {}
+        Dim chno As Integer = Block.LastIndexOf("#")
+        If chno <= 0 Then Return If(TryCast(m_blockhash(Block), String()), New String() {})
+        Dim file As String = Block.Substring(0, chno)
+        Dim name As String = Block.Substring(chno + 1)
         Dim ini As New taoIniProf
-        Dim n As Integer = ini.GetIniInteger(block, "count", 0, file)
-        Return Enumerable.Range(0, n).Select(Function(i) ini.GetIniString(block, i.ToString, "", file)).ToArray()
+        Dim n As Integer = ini.GetIniInteger(name, "count", 0, file)
+        Return Enumerable.Range(0, n).SelectMany(Function(i) Split(ini.GetIniString(name, i.ToString, "", file), Chr(4))).
+            Where(Function(r) r <> "").Select(Function(r) r.Replace(Chr(5), ChrW(1))).ToArray()
     End Function
+
+    ''' <summary>
+    ''' Draws a block's records with a pen of the style, as a page is drawn.
+    ''' </summary>
+    Friend Sub BlockDraw(ByVal grfx As Graphics, ByVal records As IEnumerable(Of String))
+        PageDraw(grfx, records, NewTaoPen())
+    End Sub
 #End Region
 
 #Region "記録"
@@ -508,6 +517,19 @@ Public Class TalteLix
 
     Private Sub BeginPrint(ByVal sender As Object, ByVal e As PrintEventArgs)
         m_printpage = 0
+        PrintStart()
+    End Sub
+
+    Private Sub PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs)
+        PagePrint(e.Graphics, m_printpage, e.PageSettings.HardMarginX * 0.254F, e.PageSettings.HardMarginY * 0.254F)
+        m_printpage += 1
+        e.HasMorePages = m_printpage < m_pages.Count
+    End Sub
+
+    ''' <summary>
+    ''' Before the first page: a new pen for the replay, and the EM printer's hard-margin offset.
+    ''' </summary>
+    Friend Sub PrintStart()
         m_drawpen = NewTaoPen()
         Dim l, t, r, b As Single
         m_out.OffX = 0
@@ -524,20 +546,17 @@ Public Class TalteLix
     End Sub
 
     ''' <summary>
-    ''' One page: the top sheet, the page's records, the header and footer, the end sheet, with the
-    ''' origin at the style's margins.
+    ''' One page onto grfx, whose origin is HardX, HardY mm from the paper's corner: the top
+    ''' sheet, the page's records, the header and footer, the end sheet, with the origin at the
+    ''' style's margins.
     ''' </summary>
-    Private Sub PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs)
-        Dim grfx As Graphics = e.Graphics
+    Friend Sub PagePrint(ByVal grfx As Graphics, ByVal Page As Integer, ByVal HardX As Single, ByVal HardY As Single)
         grfx.PageUnit = GraphicsUnit.Millimeter
-        grfx.TranslateTransform(tao_MarginLeft - e.PageSettings.HardMarginX * 0.254F + m_out.OffX,
-                                tao_MarginTop - e.PageSettings.HardMarginY * 0.254F + m_out.OffY)
-        PageDraw(grfx, BlockRecords(tao_TopSheet), NewTaoPen())
-        PageDraw(grfx, m_pages(m_printpage), m_drawpen)
+        grfx.TranslateTransform(tao_MarginLeft - HardX + m_out.OffX, tao_MarginTop - HardY + m_out.OffY)
+        BlockDraw(grfx, BlockRecords(tao_TopSheet))
+        PageDraw(grfx, m_pages(Page), m_drawpen)
         HeaderFooterDraw(grfx)
-        PageDraw(grfx, BlockRecords(tao_EndSheet), NewTaoPen())
-        m_printpage += 1
-        e.HasMorePages = m_printpage < m_pages.Count
+        BlockDraw(grfx, BlockRecords(tao_EndSheet))
     End Sub
 
     ''' <summary>
