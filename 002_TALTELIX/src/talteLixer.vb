@@ -338,8 +338,9 @@ Partial Friend Class talteLixer
 
     Friend Function PrinterIsValid(ByVal PrinterName As String) As Boolean
         Dim ret As Boolean = False
-        ' An empty name is reported as invalid without creating a PrintDocument.
-        If PrinterName <> "" Then
+        ' An empty or uninstalled name is reported as invalid without creating a PrintDocument
+        ' (Mono throws on an unknown printer name).
+        If PrinterName <> "" AndAlso IsPrinterName(PrinterName) Then
             Dim pDoc As New PrintDocument
             pDoc.PrinterSettings.PrinterName = PrinterName
             ret = pDoc.PrinterSettings.IsValid

@@ -115,15 +115,14 @@ Public Class taoPreviewData
         If prnname = "" Then       ' ブランクの時は、既定のプリンターを採用
             prnname = mc_talteLixer.DefaultPrinterName()
         End If
-        ' The name is set before validation, so an invalid name stays in the document's settings
-        ' after -10 is returned.
-        m_prndoc.PrinterSettings.PrinterName = prnname
+        ' The name is set after validation: Mono throws on an unknown printer name.
         If mc_talteLixer.PrinterIsValid(prnname) = False Then
             ' エラークラス設定
             m_taoerror.Fatalmsg("PrinterNameCheck = プリンタ未接続 ( " & prnname & " )")
             m_taoerror.ErrorShow(m_ownerfont)       ' add 2011.04.20
             Return -10
         End If
+        m_prndoc.PrinterSettings.PrinterName = prnname
         g_outprnname = prnname
         PrinterName = prnname
         Return 0        ' プレヴューデーターモード
