@@ -143,10 +143,10 @@ Friend Class taoStyleIni
         cmbMainFont.DataSource = fonts
         cmbMainFont.Text = m_TalteLix.tao_FontName
         cmbHeaderFont.DisplayMember = "Name"  '値ではなく名前を表示させる
-        cmbHeaderFont.DataSource = fonts
+        cmbHeaderFont.DataSource = fonts.Clone()
         cmbHeaderFont.Text = m_TalteLix.tao_HeaderFontName
         cmbFooterFont.DisplayMember = "Name"  '値ではなく名前を表示させる
-        cmbFooterFont.DataSource = fonts
+        cmbFooterFont.DataSource = fonts.Clone()
         cmbFooterFont.Text = m_TalteLix.tao_FooterFontName
     End Sub
     '*** フォントサイズ
