@@ -214,7 +214,7 @@ Public Class Clstaofunction
         Else
             Dim m, c As Single
             m = (y2 - y1) / (x2 - x1)
-            c = m * x1 + y1
+            c = y1 - m * x1
             Dim j As Integer = EllipseLineCross(ex, ey, a, b, m, c, pos)
             Return j
 
@@ -241,7 +241,7 @@ Public Class Clstaofunction
 
         gekai = ex * ex / ac + (oys * oys) / bc - 1
 
-        a1 = -4 / ac + 2 * m * (c - ey) / bc
+        a1 = -2 * ex / ac + 2 * m * (c - ey) / bc
         b1 = 1 / ac + mc / bc
 
         Dim cr As Single
@@ -251,13 +251,13 @@ Public Class Clstaofunction
             '2交点
             Dim crs As Single = Math.Sqrt(cr)
             Dim wx, wy As Single
-            wx = (-a1 + crs) / (2 * gekai)
+            wx = (-a1 + crs) / (2 * b1)
             wy = m * wx + c
 
             ReDim pos(1)
             pos(0) = New PointF(wx, wy)
 
-            wx = (-a1 - crs) / (2 * gekai)
+            wx = (-a1 - crs) / (2 * b1)
             wy = m * wx + c
             pos(1) = New PointF(wx, wy)
         ElseIf cr = 0 Then
@@ -265,7 +265,7 @@ Public Class Clstaofunction
 
 
             Dim wx, wy As Single
-            wx = (-a1) / (2 * gekai)
+            wx = (-a1) / (2 * b1)
             wy = m * wx + c
             ReDim pos(0)
             pos(0) = New PointF(wx, wy)
