@@ -18,6 +18,8 @@ Public Class TalteLix
     Private ReadOnly m_brush As New Tao_brush
     Private ReadOnly m_pen As Tao_pen
     Private m_drawpen As Tao_pen                ' 再生用ペン (印刷の都度作る)
+    Private m_topsheet() As String = {}         ' 印刷中のトップシート・エンドシートのレコード
+    Private m_endsheet() As String = {}
 
     Friend m_custompaper() As PaperSize = {}
     Friend m_styleread As Integer = 0
@@ -527,10 +529,13 @@ Public Class TalteLix
     End Sub
 
     ''' <summary>
-    ''' Before the first page: a new pen for the replay, and the EM printer's hard-margin offset.
+    ''' Before the first page: a new pen for the replay, the page sheets' records, and the EM
+    ''' printer's hard-margin offset.
     ''' </summary>
     Friend Sub PrintStart()
         m_drawpen = NewTaoPen()
+        m_topsheet = BlockRecords(tao_TopSheet)
+        m_endsheet = BlockRecords(tao_EndSheet)
         Dim l, t, r, b As Single
         m_out.OffX = 0
         m_out.OffY = 0
@@ -553,10 +558,10 @@ Public Class TalteLix
     Friend Sub PagePrint(ByVal grfx As Graphics, ByVal Page As Integer, ByVal HardX As Single, ByVal HardY As Single)
         grfx.PageUnit = GraphicsUnit.Millimeter
         grfx.TranslateTransform(tao_MarginLeft - HardX + m_out.OffX, tao_MarginTop - HardY + m_out.OffY)
-        BlockDraw(grfx, BlockRecords(tao_TopSheet))
+        BlockDraw(grfx, m_topsheet)
         PageDraw(grfx, m_pages(Page), m_drawpen)
         HeaderFooterDraw(grfx)
-        BlockDraw(grfx, BlockRecords(tao_EndSheet))
+        BlockDraw(grfx, m_endsheet)
     End Sub
 
     ''' <summary>
