@@ -461,9 +461,7 @@ Public Class TalteLix
                 Case "string"
                     Dim fmt As New StringFormat
                     AlignFormat(CInt(para(4)), CInt(para(5)), fmt)
-                    '*** 文字の位置は座標変換で渡す (Mono の DrawString は位置に PageUnit を掛けない)
-                    grfx.TranslateTransform(CSng(para(2)), CSng(para(3)))
-                    m_out.taoString(grfx, para(1), RecordFont(para), RecordBrush(para), 0, 0, 0, fmt)
+                    TextDraw(grfx, para(1), RecordFont(para), RecordBrush(para), CSng(para(2)), CSng(para(3)), fmt)
                 Case "line"
                     m_out.taoLine(grfx, RecordPen(para, pen), para)
                 Case "rect"
@@ -592,9 +590,18 @@ Public Class TalteLix
             ty = y0 + side * style / 2
         End If
         fmt.LineAlignment = If(style >= 5, StringAlignment.Center, If(side < 0, StringAlignment.Far, StringAlignment.Near))
+        TextDraw(grfx, txt, fnt, Brushes.Black, w * CInt(align) / 2, ty, fmt)
+    End Sub
+
+    ''' <summary>
+    ''' Text at (X, Y) through TaoOut. The origin is moved there and the text drawn at it, since
+    ''' Mono's DrawString does not scale its position by PageUnit.
+    ''' </summary>
+    Private Sub TextDraw(ByVal grfx As Graphics, ByVal txt As String, ByVal fnt As Font, ByVal brs As Brush,
+                         ByVal X As Single, ByVal Y As Single, ByVal fmt As StringFormat)
         Dim state As Drawing2D.GraphicsState = grfx.Save()
-        grfx.TranslateTransform(w * CInt(align) / 2, ty)
-        grfx.DrawString(txt, fnt, Brushes.Black, 0, 0, fmt)
+        grfx.TranslateTransform(X, Y)
+        m_out.taoString(grfx, txt, fnt, brs, 0, 0, 0, fmt)
         grfx.Restore(state)
     End Sub
 
