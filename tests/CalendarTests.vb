@@ -91,7 +91,7 @@ Public Class CalendarTests
     End Sub
 
     <Fact>
-    Public Sub WindowStartsFollowsTheYearAndPrintsAMonth()
+    Public Sub WindowStartsFollowsTheYearAndPrintsAMonthOnThePickedPrinter()
         Dim file As String = WriteCsv("test_window.csv", "2025/1/1,元日", "2027/1/1,元日")
         Try
             Using frm As New frmcarender
@@ -107,9 +107,10 @@ Public Class CalendarTests
                 frm.NumMonth1.Value = 2
                 frm.NumMonth2.Value = 2
                 frm.chkyear.Checked = True
-                Dim before() As String = PdfFiles()
+                frm.cmbprinter.SelectedItem = "PDF2"
+                Dim before() As String = PdfFiles("PDF2")
                 frm.cmdprint.PerformClick()
-                Assert.Equal(2, NewPdfPages(before))
+                Assert.Equal(2, NewPdfPages(before, "PDF2"))
                 frm.cmdexit.PerformClick()
                 Assert.False(frm.Visible)
             End Using

@@ -6,15 +6,18 @@ Imports TALTELIX
 ''' </summary>
 Public Class PrintTests
     ''' <summary>
-    ''' Page 0 of tl drawn onto an A4 bitmap at 100 dpi (paper corner at the origin).
+    ''' The first pages of tl drawn onto an A4 bitmap at 100 dpi (paper corner at the origin),
+    ''' through one Graphics, as Mono hands the same Graphics to every page.
     ''' </summary>
-    Private Function PageBitmap(ByVal tl As TALTELIX.TalteLix) As Bitmap
+    Private Function PageBitmap(ByVal tl As TALTELIX.TalteLix, Optional ByVal pages As Integer = 1) As Bitmap
         Dim bm As New Bitmap(827, 1169)
         bm.SetResolution(100, 100)
         Using g As Graphics = Graphics.FromImage(bm)
             g.Clear(Color.White)
             tl.PrintStart()
-            tl.PagePrint(g, 0, 0, 0)
+            For page As Integer = 0 To pages - 1
+                tl.PagePrint(g, page, 0, 0)
+            Next
         End Using
         Return bm
     End Function
@@ -47,6 +50,19 @@ Public Class PrintTests
                 End If
             Next
         Next
+    End Sub
+
+    <Fact>
+    Public Sub EveryPageStartsAtTheMarginsNotWhereThePageBeforeLeftOff()
+        Dim tl As New TALTELIX.TalteLix
+        For page As Integer = 1 To 3
+            If page > 1 Then tl.tao_NewPage()
+            tl.tao_FillRectangle(0, 0, 10, 10, tl.tao_Brush.SolidBrushData(Color.Red))
+        Next
+        Dim bm As Bitmap = PageBitmap(tl, 3)
+        Assert.True(Ink(bm, Px(15 + 5), Px(15 + 5)))
+        Assert.False(Ink(bm, Px(30 + 5), Px(30 + 5)))
+        Assert.False(Ink(bm, Px(45 + 5), Px(45 + 5)))
     End Sub
 
     <Fact>
@@ -87,6 +103,19 @@ Public Class PrintTests
         Dim before() As String = PdfFiles()
         Assert.Equal(0, tl.tao_Print())
         Assert.Equal(2, NewPdfPages(before))
+    End Sub
+
+    <Fact>
+    Public Sub CustomPaperPrintsOnItsOwnSize()
+        Dim tl As New TALTELIX.TalteLix
+        tl.CustomPaper = {New PaperSize("(custom)Card105", 413, 583)}
+        Dim sdata() As String = TalteLixTests.StyleArray("0")
+        sdata(1) = "(custom)Card105" : sdata(37) = "(custom)Card105"
+        tl.toTalteLixValue(sdata)
+        tl.tao_String("card", 10, 10)
+        Dim before() As String = PdfFiles()
+        Assert.Equal(0, tl.tao_Print())
+        Assert.Matches("Page size: +297(\.\d+)? x 419\b", NewPdfInfo(before))
     End Sub
 
     <Fact>

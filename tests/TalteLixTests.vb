@@ -29,8 +29,8 @@ Public Class TalteLixTests
         Assert.Equal(1, changed)
         tl.talteLixerSet(cmb, "NoSuchPrinter")
         Assert.Equal("PDF", cmb.Text)
-        tl.talteLixerSet(cmb, "pdf")
-        Assert.Equal("PDF", cmb.Text)
+        tl.talteLixerSet(cmb, "pdf2")
+        Assert.Equal("PDF2", cmb.Text)
         Assert.True(tl.talteLixerOffLine("PDF"))
     End Sub
 

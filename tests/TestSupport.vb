@@ -24,23 +24,23 @@ Friend Module TestSupport
         timer.Start()
     End Sub
 
-    Friend ReadOnly PdfDir As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
-
     ''' <summary>
-    ''' The PDFs there now, each as path|write time (the stand-in may write a job over an older
-    ''' file of the same name).
+    ''' The PDFs in the printer stand-in's folder of that queue (~/PDF, ~/PDF2) now, each as
+    ''' path|write time (the stand-in may write a job over an older file of the same name).
     ''' </summary>
-    Friend Function PdfFiles() As String()
-        If Not Directory.Exists(PdfDir) Then Return New String() {}
-        Return Directory.GetFiles(PdfDir, "*.pdf").Select(Function(f) f & "|" & File.GetLastWriteTimeUtc(f).Ticks).ToArray()
+    Friend Function PdfFiles(Optional ByVal queue As String = "PDF") As String()
+        Dim dir As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), queue)
+        If Not Directory.Exists(dir) Then Return New String() {}
+        Return Directory.GetFiles(dir, "*.pdf").Select(Function(f) f & "|" & File.GetLastWriteTimeUtc(f).Ticks).ToArray()
     End Function
 
     ''' <summary>
-    ''' The page count of the first PDF written since before, once the printer stand-in wrote it.
+    ''' pdfinfo's report on the first PDF written since before, once the printer stand-in wrote
+    ''' it; "" when none came.
     ''' </summary>
-    Friend Function NewPdfPages(ByVal before() As String) As Integer
+    Friend Function NewPdfInfo(ByVal before() As String, Optional ByVal queue As String = "PDF") As String
         For i As Integer = 1 To 120
-            Dim made As String = PdfFiles().Except(before).FirstOrDefault()
+            Dim made As String = PdfFiles(queue).Except(before).FirstOrDefault()
             If made IsNot Nothing Then
                 made = made.Substring(0, made.LastIndexOf("|"c))
                 Thread.Sleep(1000)
@@ -48,12 +48,17 @@ Friend Module TestSupport
                 Using p As Process = Process.Start(info)
                     Dim text As String = p.StandardOutput.ReadToEnd()
                     p.WaitForExit()
-                    Dim line As String = text.Split(ChrW(10)).FirstOrDefault(Function(l) l.StartsWith("Pages:"))
-                    If line IsNot Nothing Then Return CInt(line.Substring(6).Trim)
+                    Return text
                 End Using
             End If
             Thread.Sleep(500)
         Next
-        Return 0
+        Return ""
+    End Function
+
+    ''' <summary>The page count of the first PDF written since before (0 when none came).</summary>
+    Friend Function NewPdfPages(ByVal before() As String, Optional ByVal queue As String = "PDF") As Integer
+        Dim line As String = NewPdfInfo(before, queue).Split(ChrW(10)).FirstOrDefault(Function(l) l.StartsWith("Pages:"))
+        Return If(line Is Nothing, 0, CInt(line.Substring(6).Trim))
     End Function
 End Module

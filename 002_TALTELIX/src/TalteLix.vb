@@ -497,8 +497,12 @@ Public Class TalteLix
     Public Function tao_Print(Optional ByVal Mode As taoPreviewData.TalteLixMode = taoPreviewData.TalteLixMode.DirectPrintMode,
                               Optional ByVal DocumentName As String = "") As Integer
         If Mode = taoPreviewData.TalteLixMode.PageSetMode AndAlso tao_StyleEdit() = 0 Then Return -1
+        m_paper = FindPaper(tao_PrinterName, tao_PaperName)
+        '*** カスタム用紙はプリンタの既定の用紙で検査し、カスタムの大きさで印刷する
+        Dim papername As String = tao_PaperName
+        If papername.IndexOf("(custom)") >= 0 Then mc_talteLixer.GetPrinterDefaultPaper(tao_PrinterName, papername)
         Dim preview As New taoPreviewData(OwnerFont())
-        Dim ret As Integer = preview.StartDoc(DocumentName, tao_PrinterName, tao_PaperName, tao_PaperOrient)
+        Dim ret As Integer = preview.StartDoc(DocumentName, tao_PrinterName, papername, tao_PaperOrient)
         If ret < 0 Then Return ret
         Using doc As PrintDocument = preview.PrintDocument
             doc.DefaultPageSettings.PaperSize = m_paper
@@ -554,12 +558,14 @@ Public Class TalteLix
     ''' style's margins.
     ''' </summary>
     Friend Sub PagePrint(ByVal grfx As Graphics, ByVal Page As Integer, ByVal HardX As Single, ByVal HardY As Single)
+        Dim state As Drawing2D.GraphicsState = grfx.Save()      ' Mono は全ページに同じ Graphics を渡す
         grfx.PageUnit = GraphicsUnit.Millimeter
         grfx.TranslateTransform(tao_MarginLeft - HardX + m_out.OffX, tao_MarginTop - HardY + m_out.OffY)
         BlockDraw(grfx, m_topsheet)
         PageDraw(grfx, m_pages(Page), m_drawpen)
         HeaderFooterDraw(grfx)
         BlockDraw(grfx, m_endsheet)
+        grfx.Restore(state)
     End Sub
 
     ''' <summary>
