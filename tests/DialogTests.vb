@@ -38,6 +38,13 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Public Sub IniProfWritesNothingWithoutAFileName()
+        Dim ini As New taoIniProf
+        ini.WriteIniString("B1", "count", "1", "")
+        Assert.Equal("x", ini.GetIniString("B1", "count", "x", ""))
+    End Sub
+
+    <Fact>
     Public Sub StyleSavedComesBackInReadOrderAndIsApplied()
         Dim file As String = TempFile(".ini")
         Dim sdata() As String = TalteLixTests.StyleArray("1")

@@ -94,4 +94,19 @@ Public Class TalteLixTests
         Assert.Equal(297 - 40, tl.talteLixableWidth, 0)
         Assert.Equal(210 - 60, tl.talteLixableHeight, 0)
     End Sub
+
+    <Fact>
+    Public Sub StyleNamingAPrinterThatIsNotInstalledEndsInThePrinterError()
+        Dim tl As New TALTELIX.TalteLix
+        Dim sdata() As String = StyleArray("0")
+        sdata(0) = "GonePrinter" : sdata(36) = "GonePrinter"
+        tl.toTalteLixValue(sdata)
+        Dim shown As String = ""
+        WhenShown(Of frmError)(Sub(f)
+                                   shown = f.txtFatal.Text
+                                   f.cmdOK.PerformClick()
+                               End Sub)
+        Assert.Equal(-10, tl.tao_Print())
+        Assert.Contains("GonePrinter", shown)
+    End Sub
 End Class

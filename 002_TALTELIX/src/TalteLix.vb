@@ -251,9 +251,11 @@ Public Class TalteLix
     End Sub
 
     ''' <summary>
-    ''' The printer's (or a custom) paper of that name, else the printer's default paper.
+    ''' The printer's (or a custom) paper of that name, else the printer's default paper; the
+    ''' current paper for a printer that is not installed (printing then shows the printer error).
     ''' </summary>
     Private Function FindPaper(ByVal PrinterName As String, ByVal PaperName As String) As PaperSize
+        If Not mc_talteLixer.PrinterIsValid(PrinterName) Then Return m_paper
         Dim list() As PaperSize = {}
         taoGetPaperList(PrinterName, list)
         Dim paper As PaperSize = list.FirstOrDefault(Function(p) p.PaperName = PaperName)

@@ -40,9 +40,10 @@ Public Class taoIniProf
     End Function
 
     ''' <summary>
-    ''' Writes the key, adding the section (and the file) when missing.
+    ''' Writes the key, adding the section (and the file) when missing; nothing for no file name.
     ''' </summary>
     Public Sub WriteIniString(ByVal Section As String, ByVal Key As String, ByVal Value As String, ByVal FileName As String)
+        If FileName = "" Then Exit Sub
         Dim lines As List(Of String) = ReadLines(FileName)
         Dim ndx As Integer = KeyLine(lines, Section, Key)
         If ndx >= 0 Then
