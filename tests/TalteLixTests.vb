@@ -98,7 +98,10 @@ Public Class TalteLixTests
     <Fact>
     Public Sub StyleNamingAPrinterThatIsNotInstalledEndsInThePrinterError()
         Dim tl As New TALTELIX.TalteLix
+        tl.CustomPaper = {New PaperSize("(custom)W100H50", 394, 197)}
         Dim sdata() As String = StyleArray("0")
+        sdata(1) = "(custom)W100H50"
+        tl.toTalteLixValue(sdata)
         sdata(0) = "GonePrinter" : sdata(36) = "GonePrinter"
         tl.toTalteLixValue(sdata)
         Dim shown As String = ""
