@@ -49,10 +49,22 @@ Public Class Clscalender
     ''' </summary>
     Public ReadOnly Property RawFileList As String()
         Get
-            Dim raws = Directory.GetFiles(My.Application.Info.DirectoryPath, "*.csv").
-                Select(Function(f) New With {.Name = Path.GetFileName(f), .Days = RawRead(f)}).
-                Where(Function(r) r.Days.Count > 0)
-            Return raws.OrderByDescending(Function(r) r.Days.Keys.Max()).Select(Function(r) r.Name).ToArray()
+            Dim names As New List(Of String)
+            Dim lastdays As New List(Of Date)
+            Dim first, last As Date
+            For Each f As String In Directory.GetFiles(My.Application.Info.DirectoryPath, "*.csv")
+                Dim days As Dictionary(Of Date, String) = RawRead(f)
+                If days.Count = 0 Then Continue For
+                RawRange(days, first, last)
+                '最後の日の新しい順に並べる
+                Dim ndx As Integer = 0
+                While ndx < lastdays.Count AndAlso lastdays(ndx) >= last
+                    ndx += 1
+                End While
+                names.Insert(ndx, Path.GetFileName(f))
+                lastdays.Insert(ndx, last)
+            Next
+            Return names.ToArray()
         End Get
     End Property
 
@@ -61,9 +73,11 @@ Public Class Clscalender
     ''' </summary>
     Public WriteOnly Property SyujituRawFile As String
         Set(ByVal value As String)
+            Dim first, last As Date
             m_rawholiday = RawRead(value)
-            m_rawmin = m_rawholiday.Keys.Min().Year
-            m_rawmax = m_rawholiday.Keys.Max().Year
+            RawRange(m_rawholiday, first, last)
+            m_rawmin = first.Year
+            m_rawmax = last.Year
         End Set
     End Property
 
@@ -92,6 +106,18 @@ Public Class Clscalender
         Next
         Return days
     End Function
+
+    ''' <summary>
+    ''' データの最初の日と最後の日
+    ''' </summary>
+    Private Sub RawRange(ByVal days As Dictionary(Of Date, String), ByRef first As Date, ByRef last As Date)
+        first = Date.MaxValue
+        last = Date.MinValue
+        For Each day As Date In days.Keys
+            If day < first Then first = day
+            If day > last Then last = day
+        Next
+    End Sub
 #End Region
 
 #Region "元号と祝日"
@@ -113,7 +139,11 @@ Public Class Clscalender
     ''' </summary>
     Friend Function Holidays(ByVal year As Integer) As Dictionary(Of Date, String)
         If CheckRaw OrElse m_rawholiday.Count = 0 Then Return RuleHolidays(year)
-        Return m_rawholiday.Where(Function(h) h.Key.Year = year).ToDictionary(Function(h) h.Key, Function(h) h.Value)
+        Dim days As New Dictionary(Of Date, String)
+        For Each h As KeyValuePair(Of Date, String) In m_rawholiday
+            If h.Key.Year = year Then days.Add(h.Key, h.Value)
+        Next
+        Return days
     End Function
 
     ''' <summary>
@@ -125,8 +155,8 @@ Public Class Clscalender
                                     "5/4みどりの日", "5/5こどもの日", "8/11山の日", "11/3文化の日", "11/23勤労感謝の日"}
         For Each f As String In fixedday
             Dim md() As String = f.Split("/"c)
-            Dim dd As String = New String(md(1).TakeWhile(Function(c) Char.IsDigit(c)).ToArray())
-            days(New Date(year, CInt(md(0)), CInt(dd))) = md(1).Substring(dd.Length)
+            Dim dd As Integer = CInt(Val(md(1)))
+            days(New Date(year, CInt(md(0)), dd)) = md(1).Substring(dd.ToString.Length)
         Next
         days(NthMonday(year, 1, 2)) = "成人の日"
         days(NthMonday(year, 7, 3)) = "海の日"
@@ -135,12 +165,13 @@ Public Class Clscalender
         days(New Date(year, 3, EquinoxDay(year, 20.8431))) = "春分の日"
         days(New Date(year, 9, EquinoxDay(year, 23.2488))) = "秋分の日"
         '前日と翌日が祝日の日は国民の休日
-        For Each day As Date In days.Keys.ToList()
+        For Each day As Date In New List(Of Date)(days.Keys)
             Dim nextday As Date = day.AddDays(1)
             If Not days.ContainsKey(nextday) AndAlso days.ContainsKey(nextday.AddDays(1)) Then days(nextday) = "国民の休日"
         Next
         '日曜の祝日は、その後の祝日でない最初の日が振替休日
-        For Each day As Date In days.Keys.Where(Function(d) d.DayOfWeek = DayOfWeek.Sunday).ToList()
+        For Each day As Date In New List(Of Date)(days.Keys)
+            If day.DayOfWeek <> DayOfWeek.Sunday Then Continue For
             Dim sub1 As Date = day.AddDays(1)
             While days.ContainsKey(sub1)
                 sub1 = sub1.AddDays(1)
@@ -206,7 +237,9 @@ Public Class Clscalender
         Dim headH As Single = 8
         Dim cw As Single = W / 7
         Dim rh As Single = (H - top - headH) / rows
+        Dim widths(6) As Single
         For c As Integer = 0 To 6
+            widths(c) = cw
             tl.tao_String(WeekName(c), c * cw + cw / 2, top + headH / 2, 1, 1, FontData(11, FontStyle.Bold), BrushData(WeekColor(c)))
         Next
         For d As Integer = 1 To days
@@ -222,9 +255,12 @@ Public Class Clscalender
                 tl.tao_String(m_lunar.Rokuyou(day), x + cw - 1.5F, y + 1, 2, 0, FontData(8, FontStyle.Regular))
             End If
         Next
-        Dim heights As New List(Of Single) From {headH}
-        heights.AddRange(Enumerable.Repeat(rh, rows))
-        tl.tao_Table(0, top, Enumerable.Repeat(cw, 7).ToArray(), heights.ToArray(), tl.tao_Pen.BlackPenData(0.3F))
+        Dim heights(rows) As Single
+        heights(0) = headH
+        For r As Integer = 1 To rows
+            heights(r) = rh
+        Next
+        tl.tao_Table(0, top, widths, heights, tl.tao_Pen.BlackPenData(0.3F))
     End Sub
 
     ''' <summary>

@@ -59,7 +59,13 @@ Public Class TalteLix
         Dim n As Integer = mc_talteLixer.GetInstalledPrinters(list)
         cmb.Items.Clear()
         cmb.Items.AddRange(list)
-        Dim ndx As Integer = Array.FindIndex(list, Function(p) String.Compare(p, PrinterName, True) = 0)
+        Dim ndx As Integer = -1
+        For i As Integer = 0 To list.Length - 1
+            If String.Compare(list(i), PrinterName, True) = 0 Then
+                ndx = i
+                Exit For
+            End If
+        Next
         If ndx < 0 Then ndx = Array.IndexOf(list, tao_DefaultPrinter)
         If ndx < 0 AndAlso n > 0 Then ndx = 0
         cmb.SelectedIndex = ndx
@@ -84,7 +90,10 @@ Public Class TalteLix
     Public Sub taoGetPaperList(ByVal PrinterName As String, ByRef PaperList() As PaperSize)
         Dim list() As PaperSize = {}
         mc_talteLixer.GetPapers(PrinterName, list)
-        PaperList = list.Concat(m_custompaper).ToArray()
+        Dim n As Integer = list.Length
+        ReDim Preserve list(n + m_custompaper.Length - 1)
+        m_custompaper.CopyTo(list, n)
+        PaperList = list
     End Sub
 
     ''' <summary>
@@ -258,7 +267,13 @@ Public Class TalteLix
         If Not mc_talteLixer.PrinterIsValid(PrinterName) Then Return m_paper
         Dim list() As PaperSize = {}
         taoGetPaperList(PrinterName, list)
-        Dim paper As PaperSize = list.FirstOrDefault(Function(p) p.PaperName = PaperName)
+        Dim paper As PaperSize = Nothing
+        For Each p As PaperSize In list
+            If p.PaperName = PaperName Then
+                paper = p
+                Exit For
+            End If
+        Next
         If paper Is Nothing Then mc_talteLixer.GetPrinterDefaultPaper(PrinterName, paper)
         Return If(paper, m_paper)
     End Function
@@ -336,8 +351,13 @@ Public Class TalteLix
         Dim name As String = Block.Substring(chno + 1)
         Dim ini As New taoIniProf
         Dim n As Integer = ini.GetIniInteger(name, "count", 0, file)
-        Return Enumerable.Range(0, n).SelectMany(Function(i) Split(ini.GetIniString(name, i.ToString, "", file), Chr(4))).
-            Where(Function(r) r <> "").Select(Function(r) r.Replace(Chr(5), ChrW(1))).ToArray()
+        Dim records As New List(Of String)
+        For i As Integer = 0 To n - 1
+            For Each r As String In Split(ini.GetIniString(name, i.ToString, "", file), Chr(4))
+                If r <> "" Then records.Add(r.Replace(Chr(5), ChrW(1)))
+            Next
+        Next
+        Return records.ToArray()
     End Function
 
     ''' <summary>
@@ -370,12 +390,6 @@ Public Class TalteLix
         End Get
     End Property
 
-    Public ReadOnly Property tao_Color As ClsColor
-        Get
-            Return m_color
-        End Get
-    End Property
-
     ''' <summary>Appends a record (fields joined by ChrW(1)) to the current page.</summary>
     Friend Sub psOutDataAdd(ByVal rec As String)
         m_pages(m_pages.Count - 1).Add(rec)
@@ -398,7 +412,11 @@ Public Class TalteLix
     ''' <summary>Each page's records joined by Chr(2).</summary>
     Public ReadOnly Property tao_PageData As String()
         Get
-            Return m_pages.Select(Function(p) String.Join(Chr(2), p)).ToArray()
+            Dim data(m_pages.Count - 1) As String
+            For i As Integer = 0 To m_pages.Count - 1
+                data(i) = String.Join(Chr(2), m_pages(i))
+            Next
+            Return data
         End Get
     End Property
 
@@ -428,9 +446,17 @@ Public Class TalteLix
     ''' A grid at (X, Y): column widths and row heights in mm.
     ''' </summary>
     Public Sub tao_Table(ByVal X As Single, ByVal Y As Single, ByVal Widths() As Single, ByVal Heights() As Single, Optional ByVal PenData As String = "")
-        psOutData("table", X, Y, Widths.Length - 1, Heights.Length - 1, Widths.Sum(), Heights.Sum(),
+        psOutData("table", X, Y, Widths.Length - 1, Heights.Length - 1, SingleSum(Widths), SingleSum(Heights),
                   Single2String(Widths, ChrW(1)), Single2String(Heights, ChrW(1)), PenData)
     End Sub
+
+    Private Function SingleSum(ByVal data() As Single) As Single
+        Dim sum As Double = 0
+        For Each v As Single In data
+            sum += v
+        Next
+        Return CSng(sum)
+    End Function
 #End Region
 
 #Region "再生と印刷"

@@ -8,7 +8,11 @@ Friend Class tabPageManager
 
     Public Sub New(ByVal tab As TabControl)
         m_tab = tab
-        m_pages = tab.TabPages.Cast(Of TabPage)().ToArray()
+        Dim pages(tab.TabPages.Count - 1) As TabPage
+        For i As Integer = 0 To pages.Length - 1
+            pages(i) = tab.TabPages(i)
+        Next
+        m_pages = pages
     End Sub
 
     ''' <summary>
@@ -19,7 +23,10 @@ Friend Class tabPageManager
         If Not visible Then
             m_tab.TabPages.Remove(page)
         ElseIf Not m_tab.TabPages.Contains(page) Then
-            Dim before As Integer = m_pages.Take(index).Count(Function(p) m_tab.TabPages.Contains(p))
+            Dim before As Integer = 0
+            For i As Integer = 0 To index - 1
+                If m_tab.TabPages.Contains(m_pages(i)) Then before += 1
+            Next
             m_tab.TabPages.Insert(before, page)
         End If
     End Sub

@@ -40,9 +40,17 @@ Module taltelixcommon
     ''' </summary>
     Public Function RectFRotate(ByVal rect As RectangleF, ByVal ang As Single) As RectangleF
         Dim pts() As PointF = RectFRotate(rect, ang, rect.Location)
-        Dim x1 As Single = pts.Min(Function(p) p.X)
-        Dim y1 As Single = pts.Min(Function(p) p.Y)
-        Return New RectangleF(x1, y1, pts.Max(Function(p) p.X) - x1, pts.Max(Function(p) p.Y) - y1)
+        Dim x1 As Single = pts(0).X
+        Dim y1 As Single = pts(0).Y
+        Dim x2 As Single = pts(0).X
+        Dim y2 As Single = pts(0).Y
+        For Each p As PointF In pts
+            x1 = Math.Min(x1, p.X)
+            y1 = Math.Min(y1, p.Y)
+            x2 = Math.Max(x2, p.X)
+            y2 = Math.Max(y2, p.Y)
+        Next
+        Return New RectangleF(x1, y1, x2 - x1, y2 - y1)
     End Function
 
     ''' <summary>
@@ -117,7 +125,11 @@ Module taltelixcommon
     ''' Points as x sep y sep x sep y ...
     ''' </summary>
     Public Function PointF2String(ByVal pts() As PointF, ByVal sep As String) As String
-        Return String.Join(sep, pts.Select(Function(p) p.X.ToString & sep & p.Y.ToString))
+        Dim data(pts.Length - 1) As String
+        For i As Integer = 0 To pts.Length - 1
+            data(i) = pts(i).X.ToString & sep & pts(i).Y.ToString
+        Next
+        Return String.Join(sep, data)
     End Function
 
     Public Function String2PointF(ByVal data As String, ByVal sep As String) As PointF()
@@ -131,11 +143,20 @@ Module taltelixcommon
 
     Public Function String2Single(ByVal data As String, ByVal sep As String) As Single()
         If data = "" Then Return New Single() {}
-        Return Split(data, sep).Select(Function(s) CSng(s)).ToArray()
+        Dim s() As String = Split(data, sep)
+        Dim v(s.Length - 1) As Single
+        For i As Integer = 0 To s.Length - 1
+            v(i) = CSng(s(i))
+        Next
+        Return v
     End Function
 
     Public Function Single2String(ByVal data() As Single, ByVal sep As String) As String
-        Return String.Join(sep, data.Select(Function(v) v.ToString))
+        Dim s(data.Length - 1) As String
+        For i As Integer = 0 To data.Length - 1
+            s(i) = data(i).ToString
+        Next
+        Return String.Join(sep, s)
     End Function
 
     Public Function pfData2String(ByVal data() As Single, ByVal sep As String) As String
@@ -177,7 +198,12 @@ Module taltelixcommon
     ''' Colour fields joined by ChrW(3).
     ''' </summary>
     Public Function pfColorData2Colors(ByVal ColorData As String) As Color()
-        Return Split(ColorData, ChrW(3)).Select(Function(s) pfColorData2Color(s)).ToArray()
+        Dim s() As String = Split(ColorData, ChrW(3))
+        Dim clr(s.Length - 1) As Color
+        For i As Integer = 0 To s.Length - 1
+            clr(i) = pfColorData2Color(s(i))
+        Next
+        Return clr
     End Function
 #End Region
 
@@ -312,7 +338,11 @@ Module taltelixcommon
     Public Function StyleFileRead(ByVal StyleName As String, ByVal FileName As String) As String()
         Dim ini As New taoIniProf
         If StyleName = "" OrElse Not ini.IsSection(StyleName, FileName) Then Return Nothing
-        Return m_readslot.Select(Function(i) ini.GetIniString(StyleName, m_stylekey(i), "", FileName)).ToArray()
+        Dim rdata(m_readslot.Length - 1) As String
+        For i As Integer = 0 To m_readslot.Length - 1
+            rdata(i) = ini.GetIniString(StyleName, m_stylekey(m_readslot(i)), "", FileName)
+        Next
+        Return rdata
     End Function
 
     ''' <summary>

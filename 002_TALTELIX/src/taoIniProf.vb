@@ -91,7 +91,12 @@ Public Class taoIniProf
     ''' The section names in file order; none when the file is missing.
     ''' </summary>
     Public Function GetIniSectionNames(ByVal FileName As String) As String()
-        Return ReadLines(FileName).Select(Function(l) SectionName(l)).Where(Function(s) s IsNot Nothing).ToArray()
+        Dim names As New List(Of String)
+        For Each line As String In ReadLines(FileName)
+            Dim name As String = SectionName(line)
+            If name IsNot Nothing Then names.Add(name)
+        Next
+        Return names.ToArray()
     End Function
 
     ''' <summary>
@@ -103,7 +108,7 @@ Public Class taoIniProf
 
     Private Function ReadLines(ByVal FileName As String) As List(Of String)
         If FileName = "" OrElse Not File.Exists(FileName) Then Return New List(Of String)
-        Return File.ReadAllLines(FileName).ToList()
+        Return New List(Of String)(File.ReadAllLines(FileName))
     End Function
 
     Private Function SectionName(ByVal line As String) As String
@@ -113,7 +118,10 @@ Public Class taoIniProf
     End Function
 
     Private Function SectionLine(ByVal lines As List(Of String), ByVal Section As String) As Integer
-        Return lines.FindIndex(Function(l) String.Compare(SectionName(l), Section, True) = 0)
+        For i As Integer = 0 To lines.Count - 1
+            If String.Compare(SectionName(lines(i)), Section, True) = 0 Then Return i
+        Next
+        Return -1
     End Function
 
     ''' <summary>
