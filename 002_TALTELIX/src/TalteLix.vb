@@ -528,9 +528,7 @@ Public Class TalteLix
         m_paper = FindPaper(tao_PrinterName, tao_PaperName)
         '*** カスタム用紙はプリンタの既定の用紙で検査し、カスタムの大きさで印刷する
         Dim papername As String = tao_PaperName
-        If papername.IndexOf("(custom)") >= 0 AndAlso mc_talteLixer.PrinterIsValid(tao_PrinterName) Then
-            mc_talteLixer.GetPrinterDefaultPaper(tao_PrinterName, papername)
-        End If
+        If papername.IndexOf("(custom)") >= 0 Then papername = FindPaper(tao_PrinterName, "").PaperName
         Dim preview As New taoPreviewData(OwnerFont())
         Dim ret As Integer = preview.StartDoc(DocumentName, tao_PrinterName, papername, tao_PaperOrient)
         If ret < 0 Then Return ret
