@@ -21,6 +21,19 @@ Public Class DrawingRuleTests
     End Sub
 
     <Fact>
+    Public Sub PenAndFontRecordsKeepWhatTheyCarry()
+        Dim brs As New Tao_brush With {.taocolor = New ClsColor}
+        Dim pn As New Tao_pen With {.taobrs = brs, .taocolor = New ClsColor}
+        pn.OneCmdPen("brushpen", Split(pn.BrushPenData(0.5F, PenAlignment.Center, brs.SolidBrushData(Color.Red), DashStyle.Dash), ChrW(7)))
+        Assert.NotEqual(DashStyle.Solid, pn.m_pn.DashStyle)
+        ' A new colour on a linear gradient pen keeps it a gradient.
+        Dim linear As String = pn.LinearPenData(New PointF(0, 0), New PointF(10, 0), Color.Blue, Color.Green, 1)
+        Assert.Equal(PenType.LinearGradient, pn.PenData2Pen(pn.PenColorChange(linear, Color.Red)).PenType)
+        Dim fnt As New ClsFont With {.FontScale = 2}
+        Assert.Equal(20, fnt.Para2Font({fnt.FontData("IPAGothic", 10, FontStyle.Regular)}).Size)
+    End Sub
+
+    <Fact>
     Public Sub PointsNumbersAndColoursRoundTrip()
         Dim pts() As PointF = {New PointF(1.5F, -2), New PointF(3, 4.25F)}
         Assert.Equal(pts, String2PointF(PointF2String(pts, ChrW(3)), ChrW(3)))
@@ -68,5 +81,79 @@ Public Class DrawingRuleTests
         Dim xs = pos.Select(Function(p) Math.Round(p.X, 3)).OrderBy(Function(v) v).ToArray()
         Assert.Equal({Math.Round(-d, 3), Math.Round(d, 3)}, xs)
         Assert.All(pos, Sub(p) Assert.Equal(p.X, p.Y, 3))
+
+        ' Upright and level lines between the ends of the axes cross twice, whatever their start.
+        Assert.Equal(2, New Clstaofunction().EllipseLineCross(0, 0, 5, 3, 3, -10, 3, 10, pos))
+        Assert.Equal({Math.Round(-2.4, 3), Math.Round(2.4, 3)}, pos.Select(Function(p) Math.Round(CDbl(p.Y), 3)).OrderBy(Function(v) v))
+        Assert.Equal(2, New Clstaofunction().EllipseLineCross(0, 0, 5, 3, 10, 0, -10, 0, pos))
+        Assert.Equal({-5.0, 5.0}, pos.Select(Function(p) Math.Round(CDbl(p.X), 3)).OrderBy(Function(v) v))
+    End Sub
+
+    <Fact>
+    Public Sub TiltedEllipsesAndCirclesCrossWhereTheyAreDrawn()
+        ' Turned 90 degrees, the ellipse at (10, 10) with radii 5 and 2 stands upright: the level
+        ' line y = 11 meets it at x = 10 ± 2·√(1 - 1/25).
+        Dim d As Double = Math.Round(2 * Math.Sqrt(1 - 1 / 25), 3)
+        Dim pos() As PointF = {}
+        Assert.Equal(2, EllipsLine(10, 10, 5, 2, 0, 11, 20, 11, pos, 90))
+        Assert.Equal({10 - d, 10 + d}, pos.Select(Function(p) Math.Round(CDbl(p.X), 3)).OrderBy(Function(v) v))
+        Assert.All(pos, Sub(p) Assert.Equal(11, p.Y, 3))
+        Dim xs() As Double = {}, ys() As Double = {}
+        Assert.Equal(2, New Clstaofunction().EllipsePolyCross(10, 10, 5, 2, 90, {New PointF(0, 11), New PointF(20, 11)}, xs, ys))
+        Assert.Equal({10 - d, 10 + d}, xs.Select(Function(x) Math.Round(x, 3)).OrderBy(Function(v) v))
+
+        ' Circles of radius 5 at (10, 10) and (15, 10) cross at x = 12.5, y = 10 ± √18.75.
+        Dim cross() As PointF = New Clstaofunction().CircleCross(New PointF(10, 10), 5, New PointF(15, 10), 5)
+        Assert.All(cross, Sub(p) Assert.Equal(12.5, p.X, 3))
+        Dim h As Double = Math.Round(Math.Sqrt(18.75), 3)
+        Assert.Equal({10 - h, 10 + h}, cross.Select(Function(p) Math.Round(CDbl(p.Y), 3)).OrderBy(Function(v) v))
+    End Sub
+
+    ''' <summary>True when the bitmap has a non-white pixel inside the rectangle.</summary>
+    Private Function InkIn(ByVal bm As Bitmap, ByVal area As Rectangle) As Boolean
+        For y As Integer = area.Top To area.Bottom - 1
+            For x As Integer = area.Left To area.Right - 1
+                If bm.GetPixel(x, y).ToArgb() <> Color.White.ToArgb() Then Return True
+            Next
+        Next
+        Return False
+    End Function
+
+    <Fact>
+    Public Sub DrawingRoutinesDrawWhereTheyAreToldAndLeaveTheSurfaceAsItWas()
+        Dim out As New TaoOut
+        Dim fnt As New Font("IPAGothic", 12)
+        Using bm As New Bitmap(200, 200), g As Graphics = Graphics.FromImage(bm)
+            g.Clear(Color.White)
+            out.taoString(g, "ABC", fnt, Brushes.Black, 10, 10, 100, 100)
+            out.taoRectAngle(g, Pens.Black, New RectangleF(10, 10, 20, 20), 30)
+            Assert.True(g.Transform.IsIdentity)
+
+            ' At (60, 60), not at twice that.
+            g.Clear(Color.White)
+            out.taoArc(g, Pens.Black, 60, 60, 10, 10, 0, 360, 0)
+            out.taoHatchString(g, "■", 60, 60, fnt, Brushes.Black, 0, New StringFormat)
+            Assert.True(InkIn(bm, New Rectangle(60, 60, 40, 40)))
+            Assert.False(InkIn(bm, New Rectangle(100, 0, 100, 200)))
+
+            ' A hatched text record's last field turns it: four characters stand taller than wide.
+            g.Clear(Color.White)
+            out.taoHatchString(g, {"hatchstring", "ABCD", "100", "10", "0", "0", "IPAGothic", "12", "0", "Cross", "Black", "Black", "90"})
+            Assert.False(InkIn(bm, New Rectangle(101, 0, 99, 200)))
+
+            ' Records that leave a field out still draw: an arc without its rotation flag, a ring
+            ' without a pen, a cloud with a flat side.
+            out.taoArc(g, Pens.Black, {"arc", "arc'*'50'*'50'*'10'*'10'*'0'*'90", "0"})
+            out.PiePercent(g, {"pie", "1 3", ColorToString(Color.Red, "") & " " & ColorToString(Color.Blue, ""), "50", "50", "20", "20", "5", "0"})
+            Dim square As String = PointF2String({New PointF(0, 0), New PointF(10, 0), New PointF(10, 10), New PointF(0, 10)}, Chr(4))
+            out.taoCloudFill(g, Brushes.Black, {"cloud", square, Single2String({2, 0, 2}, Chr(4)), "-1", "0", "0"})
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UprightLevelAndPointDirections()
+        Assert.Equal(HOUKOU_UP, Houkou(3, 0, 3, 5))
+        Assert.Equal(HOUKOU_RIGHT, Houkou(0, 2, 4, 2))
+        Assert.Equal(HOUKOU_POINT, Houkou(1, 1, 1, 1))
     End Sub
 End Class

@@ -266,8 +266,8 @@ Module CADFUNC
                            ByVal X2 As Single,
                            ByVal Y2 As Single) As Short
         '線の方向を求める
-        If System.Math.Abs(X1 - X2) < Gosa Then '縦線
-            If System.Math.Abs(Y1 - Y2) < Gosa Then
+        If System.Math.Abs(X1 - X2) <= Gosa Then '縦線
+            If System.Math.Abs(Y1 - Y2) <= Gosa Then
                 Houkou = HOUKOU_POINT '同じ点
             Else
                 If Y1 < Y2 Then
@@ -276,7 +276,7 @@ Module CADFUNC
                     Houkou = HOUKOU_DN '下へ
                 End If
             End If
-        ElseIf System.Math.Abs(Y1 - Y2) < Gosa Then '横線
+        ElseIf System.Math.Abs(Y1 - Y2) <= Gosa Then '横線
             If X1 < X2 Then
                 Houkou = HOUKOU_RIGHT '右へ
             Else
@@ -922,8 +922,8 @@ Module CADFUNC
 
         Q1 = (X2 - X1)
         Q2 = (Y2 - Y1) '線の始点は座標原点とする、これを必要である
-        If System.Math.Abs(Q1) < Gosa Then '縦線
-            If System.Math.Abs(Q2) < Gosa Then '同じ点
+        If System.Math.Abs(Q1) <= Gosa Then '縦線
+            If System.Math.Abs(Q2) <= Gosa Then '同じ点
                 Rad = 0
             Else
                 If Q2 < 0 Then
@@ -937,14 +937,14 @@ Module CADFUNC
             Rad = System.Math.Atan(Rad)
             '象限を決める
             If Q1 < 0 Then
-                If System.Math.Abs(Q2) < Gosa Then '１８０度、横直線
+                If System.Math.Abs(Q2) <= Gosa Then '１８０度、横直線
                     Rad = PI
                 Else
                     '90 to 270
                     Rad = PI + Rad
                 End If
             Else
-                If System.Math.Abs(Q2) < Gosa Then '0度
+                If System.Math.Abs(Q2) <= Gosa Then '0度
                     Rad = 0
                 Else
                     '270 to 360
@@ -1008,7 +1008,7 @@ Module CADFUNC
             ' vertices (1,0) then (0,1) adds π/2.
             Angle = Line2Angle(PointX, PointY, Poly(i - 1).X, Poly(i - 1).Y, PointX, PointY, Poly(i).X, Poly(i).Y)
             Sum = Sum + Angle
-            If System.Math.Abs(Fx - Poly(i).X) < Gosa And System.Math.Abs(Fy - Poly(i).Y) < Gosa Then '始点に戻った
+            If System.Math.Abs(Fx - Poly(i).X) <= Gosa And System.Math.Abs(Fy - Poly(i).Y) <= Gosa Then '始点に戻った
                 Exit For
             End If
         Next

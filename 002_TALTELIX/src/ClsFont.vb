@@ -59,7 +59,8 @@ Public Class ClsFont
                     m_fontscale = m_fontscale
                 End If
 
-                fontSize = CSng(data(2)) * m_fontscale
+                ' CreateFont applies the scale.
+                fontSize = CSng(data(2))
 
                 mojistylei = CInt([Enum].Parse(GetType(FontStyle), data(3)))
                 fntStyle = CType(mojistylei, FontStyle)

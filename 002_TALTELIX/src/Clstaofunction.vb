@@ -54,9 +54,10 @@ Public Class Clstaofunction
             as1 = (dy2 - dy1) / (dx2 - dx1)
             bs1 = dy1 - as1 * dx1 '線分で必ずこれをすること。
         Else
-            ' Handled as a vertical line at x1: touching the end of the x axis gives one point, a
-            ' line strictly between the ends gives two, otherwise the result is 0.
-            If x1 = cx - a Then
+            ' Handled as a vertical line at dx1 from the centre: touching the end of the x axis gives
+            ' one point, a line strictly between the ends gives two, otherwise the result is 0. The
+            ' points are absolute, so they are turned back about the centre.
+            If dx1 = -a Then
 
 
                 kotae = 1
@@ -65,14 +66,14 @@ Public Class Clstaofunction
                 ReDim pos(0)
                 pos(0).X = cx - a
                 pos(0).Y = cy
-            ElseIf x1 = cx + a Then
+            ElseIf dx1 = a Then
                 kotae = 1
 
 
                 ReDim pos(0)
                 pos(0).X = cx + a
                 pos(0).Y = cy
-            ElseIf cx - a < x1 And x1 < cx + a Then
+            ElseIf -a < dx1 And dx1 < a Then
                 'y=-b/a*SQRT(a2-x2)
                 'x=+b/a*SQRT(a2-y2)
 
@@ -84,16 +85,16 @@ Public Class Clstaofunction
                 kotae = 2
 
                 ReDim pos(1)
-                pos(0).X = x1
+                pos(0).X = cx + dx1
                 pos(0).Y = cy + tmp
-                pos(1).X = x1
+                pos(1).X = cx + dx1
                 pos(1).Y = cy - tmp
 
 
             End If
             If rcp <> 0 Then
                 If kotae > 0 Then
-                    RadianRotateMove(0, 0, rcp, pos)
+                    RadianRotateMove(cx, cy, rcp, pos)
                 End If
             End If
             Return kotae
@@ -179,7 +180,7 @@ Public Class Clstaofunction
 
     Public Function EllipseLineCross(ByVal ex As Single, ByVal ey As Single, ByVal a As Single, ByVal b As Single, ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal y2 As Single, ByRef pos() As PointF) As Integer
         ' Vertical and horizontal lines are checked against the ends of the axes; each Return
-        ' False converts to 0 for the Integer result.
+        ' False converts to 0 for the Integer result, and a line between the ends crosses twice.
         If x1 = x2 Then
             If x1 < ex - a Then
                 Return False
@@ -195,6 +196,7 @@ Public Class Clstaofunction
                 pos(0) = New PointF(ex + a, ey)
                 Return 1
             Else
+                Return EllipseLine(ex, ey, a, b, x1, y1, x2, y2, pos)
             End If
         ElseIf y1 = y2 Then
             If y1 < ey - b Then
@@ -203,13 +205,14 @@ Public Class Clstaofunction
                 ReDim pos(0)
                 pos(0) = New PointF(ex, ey - b)
                 Return 1
-            ElseIf x1 > ey + b Then
+            ElseIf y1 > ey + b Then
                 Return False
             ElseIf y1 = ey + b Then
                 ReDim pos(0)
                 pos(0) = New PointF(ex, ey + b)
                 Return 1
             Else
+                Return EllipseLine(ex, ey, a, b, x1, y1, x2, y2, pos)
             End If
         Else
             Dim m, c As Single
@@ -655,7 +658,7 @@ Public Class Clstaofunction
             s1 = (dy2 - dy1) / (dx2 - dx1)
             s2 = dy1 - s1 * dx1 '線分で必ずこれをすること。
         Else
-            If Lx1 = Ecx - Erx Then
+            If dx1 = -Erx Then
 
 
                 kotae = 1
@@ -665,7 +668,7 @@ Public Class Clstaofunction
                 ReDim py(0)
                 px(0) = Ecx - Erx
                 py(0) = Ecy
-            ElseIf Lx1 = Ecx + Erx Then
+            ElseIf dx1 = Erx Then
                 kotae = 1
 
 
@@ -673,7 +676,7 @@ Public Class Clstaofunction
                 ReDim py(0)
                 px(0) = Ecx + Erx
                 py(0) = Ecy
-            ElseIf Ecx - Erx < Lx1 And Lx1 < Ecx + Erx Then
+            ElseIf -Erx < dx1 And dx1 < Erx Then
                 'y=-b/a*SQRT(a2-x2)
                 'x=+b/a*SQRT(a2-y2)
 
@@ -685,16 +688,16 @@ Public Class Clstaofunction
 
                 ReDim px(1)
                 ReDim py(1)
-                px(0) = Lx1
+                px(0) = Ecx + dx1
                 py(0) = Ecy + tmp
-                px(1) = Lx1
+                px(1) = Ecx + dx1
                 py(1) = Ecy - tmp
 
 
             End If
             If rcp <> 0 Then
                 If kotae > 0 Then
-                    RadianRotateMove(0, 0, rcp, px, py)
+                    RadianRotateMove(Ecx, Ecy, rcp, px, py)
                 End If
             End If
             Return kotae
@@ -827,17 +830,17 @@ Public Class Clstaofunction
         Dim dwx, dwy, gm, a, b As Single
         dwx = cp2.X - cp1.X
         dwy = cp2.Y - cp1.Y
-        gm = dwx * dwx + dwy * dwy - r1 * r1 - r2 * r2
+        gm = dwx * dwx + dwy * dwy + r1 * r1 - r2 * r2
         gm /= 2
         a = dwx * dwx + dwy * dwy
         b = a * r1 * r1 - gm * gm
         If b > 0 Then
             b = Math.Sqrt(b)
             ReDim pos(1)
-            pos(0).X = (gm * dwx + dwy * b) / a
-            pos(0).Y = (gm * dwy - dwx * b) / a
-            pos(1).X = (gm * dwx - dwy * b) / a
-            pos(1).Y = (gm * dwy + dwx * b) / a
+            pos(0).X = cp1.X + (gm * dwx + dwy * b) / a
+            pos(0).Y = cp1.Y + (gm * dwy - dwx * b) / a
+            pos(1).X = cp1.X + (gm * dwx - dwy * b) / a
+            pos(1).Y = cp1.Y + (gm * dwy + dwx * b) / a
         End If
         Return pos
     End Function

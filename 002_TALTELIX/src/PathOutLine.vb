@@ -7,7 +7,7 @@ Imports System.Runtime.InteropServices
 ''' overloads after filling the region with GDI+.
 ''' </summary>
 Public Class PathOutLine
-    ' ---------------- BLACK_PEN 3 pixel width path outline -----------------
+    ' ---------------- BLACK_BRUSH 3 pixel width path outline -----------------
     <DllImport("gdi32.dll")> _
     Private Shared Function FrameRgn(ByVal hDC As IntPtr, ByVal hRgn As IntPtr, _
        ByVal hBrush As IntPtr, ByVal Width As Integer, ByVal Height As Integer) _
@@ -42,7 +42,7 @@ Public Class PathOutLine
         DC_BRUSH = 18
         DC_PEN = 19
     End Enum
-    ' -------------- BLACK_PEN 3 pixel width path outline -------------------
+    ' -------------- BLACK_BRUSH 3 pixel width path outline -------------------
     Public Function OutLine(ByVal grfx As Graphics, ByVal path1 As GraphicsPath) As Boolean
         ' Frames the region of one path with a 3 by 3 pixel border and returns what FrameRgn
         ' returns, so False means the frame was not drawn.
@@ -55,7 +55,9 @@ Public Class PathOutLine
             ' cannot serve further GDI+ calls such as GetHrgn.
             wk1 = grfx.GetHdc
             ' path で out line を描く
-            rplt = FrameRgn(wk1, cmp, GetStockObject(StockObjects.BLACK_PEN), 3, 3)
+            rplt = FrameRgn(wk1, cmp, GetStockObject(StockObjects.BLACK_BRUSH), 3, 3)
+            grfx.ReleaseHdc(wk1)
+            reg.ReleaseHrgn(cmp)
         End Using
         Return rplt
     End Function
@@ -84,7 +86,8 @@ Public Class PathOutLine
             cmp = reg.GetHrgn(grfx)  ' Graphics の Hdc から リージョンの hRegion を取り出す
             wk1 = grfx.GetHdc
             ' path で out line を描く
-            rplt = FrameRgn(wk1, cmp, GetStockObject(StockObjects.BLACK_PEN), 3, 3)
+            rplt = FrameRgn(wk1, cmp, GetStockObject(StockObjects.BLACK_BRUSH), 3, 3)
+            grfx.ReleaseHdc(wk1)
             ' ReleaseHrgn frees the GDI region that GetHrgn created, once FrameRgn has used it.
             reg.ReleaseHrgn(cmp)
         End Using
@@ -114,7 +117,9 @@ Public Class PathOutLine
                 End Select
                 ' The fill goes first so the frame lies on top of it, and it must precede GetHdc,
                 ' which blocks further GDI+ drawing on grfx.
-                grfx.FillRegion(New SolidBrush(fillCol), reg)        ' 下地
+                Using brs As New SolidBrush(fillCol)
+                    grfx.FillRegion(brs, reg)        ' 下地
+                End Using
                 ' 枠上をアウトラインで描く
                 Dim rgn, pen, GraphicsHdc As Integer
                 rgn = reg.GetHrgn(grfx).ToInt32
@@ -123,6 +128,7 @@ Public Class PathOutLine
                 pen = CreateSolidBrush(RGB(lineCol.R, lineCol.G, lineCol.B))
                 GraphicsHdc = grfx.GetHdc().ToInt32()
                 FrameRgn(GraphicsHdc, rgn, pen, lineWidth, lineWidth)
+                grfx.ReleaseHdc(New IntPtr(GraphicsHdc))
                 ' Both handles were created here, so DeleteObject frees the region and the brush
                 ' once the frame is drawn.
                 DeleteObject(rgn)
@@ -167,13 +173,16 @@ Public Class PathOutLine
                         Case CombineMode.Complement
                             reg.Complement(reg3)
                     End Select
-                    grfx.FillRegion(New SolidBrush(fillCol), reg)       ' 下地
+                    Using brs As New SolidBrush(fillCol)
+                        grfx.FillRegion(brs, reg)       ' 下地
+                    End Using
                     ' 枠上をアウトラインで描く
                     Dim rgn, pen, GraphicsHdc As Integer
                     rgn = reg.GetHrgn(grfx).ToInt32
                     pen = CreateSolidBrush(RGB(lineCol.R, lineCol.G, lineCol.B))
                     GraphicsHdc = grfx.GetHdc().ToInt32()
                     FrameRgn(GraphicsHdc, rgn, pen, lineWidth, lineWidth)
+                    grfx.ReleaseHdc(New IntPtr(GraphicsHdc))
                     DeleteObject(rgn)
                     DeleteObject(pen)
                 End Using
@@ -190,6 +199,7 @@ Public Class PathOutLine
         Dim reg0 As New Region(path(0))     ' 最初の path
         Dim reg1 As New Region()
         For indx As Integer = 1 To path.Length - 1
+            reg1.Dispose()
             reg1 = New Region(path(indx))
             Select Case mode(indx - 1)
                 Case CombineMode.Replace
@@ -205,13 +215,16 @@ Public Class PathOutLine
                     reg0.Complement(reg1)
             End Select
         Next
-        grfx.FillRegion(New SolidBrush(fillCol), reg0)        ' 下地
+        Using brs As New SolidBrush(fillCol)
+            grfx.FillRegion(brs, reg0)        ' 下地
+        End Using
         ' 枠上をアウトラインで描く
         Dim rgn, pen, GraphicsHdc As Integer
         rgn = reg0.GetHrgn(grfx).ToInt32
         pen = CreateSolidBrush(RGB(lineCol.R, lineCol.G, lineCol.B))
         GraphicsHdc = grfx.GetHdc().ToInt32()
         FrameRgn(GraphicsHdc, rgn, pen, lineWidth, lineWidth)
+        grfx.ReleaseHdc(New IntPtr(GraphicsHdc))
         DeleteObject(rgn)
         DeleteObject(pen)
         reg0.Dispose()

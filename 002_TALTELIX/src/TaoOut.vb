@@ -62,6 +62,7 @@ Class TaoOut
         Dim x0, y0, width As Single
         x0 = 0
         y0 = 0
+        Dim state As Drawing2D.GraphicsState = grfx.Save()
         grfx.TranslateTransform(x1, y1)
         grfx.RotateTransform(Rangle)
         For i = 0 To n - 1
@@ -72,6 +73,7 @@ Class TaoOut
             x0 += width + cspace
 
         Next i
+        grfx.Restore(state)
     End Sub
     ''' <summary>
     ''' brs が空ならば描画無し
@@ -199,6 +201,7 @@ Class TaoOut
                 pt = ArrowData(X2, Y2, 2, arw, arh)
                 ArrowDraw(grfx, brs, pt, X2, Y2, ang)
             End If
+            brs.Dispose()
 
         Else
 
@@ -628,9 +631,11 @@ Class TaoOut
                             ByVal rect As RectangleF, _
                             ByVal angle As Single)
         If angle <> 0 Then
+            Dim state As Drawing2D.GraphicsState = grfx.Save()
             grfx.TranslateTransform(rect.X, rect.Y)
             grfx.RotateTransform(angle)
             grfx.DrawRectangle(pn, 0, 0, rect.Width, rect.Height)
+            grfx.Restore(state)
         Else
             grfx.DrawRectangle(pn, rect.X, rect.Y, rect.Width, rect.Height)
         End If
@@ -691,6 +696,7 @@ Class TaoOut
             Else
                 grfx.FillRectangle(b, rect)
             End If
+            b.Dispose()
         Else
 
             Dim angle As Single = CSng(para(6))
@@ -712,6 +718,7 @@ Class TaoOut
             Else
                 grfx.FillRectangle(b, rect)
             End If
+            b.Dispose()
         End If
 
     End Sub
@@ -1078,7 +1085,7 @@ Class TaoOut
             Using brs
                 grfx.FillEllipse(brs, -Xc, -Yc, Rx, Ry)
             End Using
-            grfx.DrawEllipse(pn, -Xc, -Yc, Rx, Ry)
+            If pn IsNot Nothing Then grfx.DrawEllipse(pn, -Xc, -Yc, Rx, Ry)
         End If
 
         grfx.Restore(state)
@@ -1095,7 +1102,7 @@ Class TaoOut
         Dim state As Drawing2D.GraphicsState = grfx.Save()
         grfx.TranslateTransform(X, Y)
         grfx.RotateTransform(Angle)
-        grfx.DrawArc(pn, X, Y, Rx * 2, Ry * 2, StartAngle, SweepAngle)
+        grfx.DrawArc(pn, 0, 0, Rx * 2, Ry * 2, StartAngle, SweepAngle)
         grfx.Restore(state)
 
     End Sub
@@ -1112,7 +1119,7 @@ Class TaoOut
         Dim ry As Single = CSng(ar(4))
         Dim sa As Single = CSng(ar(5))
         Dim ea As Single = CSng(ar(6))
-        Dim rotate As Integer = CInt(para(3))
+        Dim rotate As Integer = 0
         Dim angle As Single = 0
 
         If pl >= 3 Then angle = CSng(para(2))
@@ -1167,6 +1174,9 @@ Class TaoOut
         grfx.DrawString(txt, fn, ShadowBrush, sp.X + ShadowSizeX, sp.Y + ShadowSizeY, format)
         grfx.DrawString(txt, fn, FontBrush, sp.X, sp.Y, format)
         grfx.Restore(state)
+        ShadowBrush.Dispose()
+        FontBrush.Dispose()
+        format.Dispose()
 
 
     End Sub
@@ -1265,9 +1275,10 @@ Class TaoOut
         Dim fontstyle As FontStyle = CInt(para(8))
         Dim fn As New Font(fontname, fontsize, fontstyle)
 
+        ' The rotation is an optional last field, after the hatch style and its two colours.
         Dim ang As Single = 0
-        If para.Length = 10 Then
-            ang = CSng(para(9))
+        If para.Length > 12 Then
+            ang = CSng(para(12))
         End If
 
         Dim hatchstyle As Drawing2D.HatchStyle = CInt([Enum].Parse(GetType(Drawing2D.HatchStyle), para(9)))
@@ -1304,7 +1315,7 @@ Class TaoOut
         Dim state As Drawing2D.GraphicsState = grfx.Save()
         grfx.TranslateTransform(X, Y)
         grfx.RotateTransform(Angle)
-        grfx.DrawString(txt, fn, hbr, X, Y, format)
+        grfx.DrawString(txt, fn, hbr, 0, 0, format)
         grfx.Restore(state)
 
     End Sub
@@ -1641,10 +1652,9 @@ ByVal sx As Single, ByVal sy As Single, ByVal ang As Single, ByVal format As Str
                           ByVal pos() As PointF)
 
 
+        ' WarpStringPath returns the path already warped onto pos.
         Dim gp As Drawing2D.GraphicsPath = WarpStringPath(grfx, txt, fnt, pos)
 
-        Dim Boundary As RectangleF = gp.GetBounds()
-        gp.Warp(pos, Boundary)
         grfx.FillPath(brs, gp)
         gp.Dispose()
 
@@ -1777,6 +1787,7 @@ ByVal sx As Single, ByVal sy As Single, ByVal ang As Single, ByVal format As Str
         Dim hr As Single = CSng(para(8))
         Dim gp As Drawing2D.GraphicsPath = EllipseFanPath(para)
         grfx.DrawPath(pn, gp)
+        gp.Dispose()
 
     End Sub
 
@@ -2071,6 +2082,8 @@ ByVal FukidasiNo As Integer, ByVal PosX As Single, Optional ByVal PosY As Single
 
         Dim pl As Integer = lx.Length
         For i = 0 To pl - 1
+            ' Empty entries come from segments whose circle had no positive radius.
+            If lx(i) = "" Then Continue For
             Dim ar() As String = Split(lx(i), "'*'")
 
             Dim cx, cy, r, a1, a2, RR As Single

@@ -292,7 +292,7 @@ Public Class Tao_brush
             Return Nothing
         End If
 
-        Dim PathGrd As Drawing2D.PathGradientBrush = New Drawing2D.PathGradientBrush(para3)
+        Dim PathGrd As Drawing2D.PathGradientBrush = New Drawing2D.PathGradientBrush(para3, thewrapmode)
         PathGrd.CenterColor = ra
 
         ' Surround colours are trimmed to the point count because GDI+ rejects more colours than
@@ -549,6 +549,7 @@ Public Class Tao_brush
             mypic.Dispose()
             g.Dispose()
             BS.Dispose()
+            b.Dispose()
             Return abc
         End If
 
@@ -679,7 +680,7 @@ Public Class Tao_brush
             Return Nothing
         End If
 
-        Dim PathGrd As Drawing2D.PathGradientBrush = New Drawing2D.PathGradientBrush(para3)
+        Dim PathGrd As Drawing2D.PathGradientBrush = New Drawing2D.PathGradientBrush(para3, thewrapmode)
         PathGrd.CenterColor = ra
 
         If para3.Length <> para2.Length Then

@@ -375,7 +375,9 @@ Public Class Tao_pen
                 DshStyle = CInt(str(4))
                 ' aryA is replaced by fractions, and the summed width becomes the pen width.
                 pnwidth = PenCompoundData(aryA)
+                retpen.Dispose()
                 retpen = New Pen(brs, pnwidth)
+                brs.Dispose()
                 retpen.CompoundArray = aryA
             Case "pencustomtexture"
             Case "nonpen"
@@ -450,7 +452,7 @@ Public Class Tao_pen
                 pat(4) = Me.DotLength
                 pat(5) = m_spacelen
             Case DashStyle.Custom
-                If Me.m_custumpattern <> "" Then pat = String2Single(m_custumpattern, "'*'")
+                If Me.m_custumpattern <> "" Then pat = String2Single(m_custumpattern, ChrW(3))
         End Select
         Return pat
     End Function
@@ -665,6 +667,7 @@ Public Class Tao_pen
                 Dim bspendashstyle As Integer = CInt(para(4))
                 Dim bspenalign As PenAlignment = CInt(para(5))
                 m_pn = BrushPen(bspenbrsdata, bspenWid, bspenalign)
+                m_pn.DashStyle = bspendashstyle
                 PenDashPattern(m_pn)
             Case "dashoption"
                 m_dashoption = CBool(para(1))
@@ -896,13 +899,14 @@ Public Class Tao_pen
         Me.PenColor = clr
         Dim warningStr As String = If(clr = Color.Black, "penblack", "pensolid")
         Dim str() As String = Split(pendata, ChrW(7))
-        ' Only records holding a colour keyed "colordata1" are edited, and field 1 is then set to
-        ' a solid kind. PenColor is updated even when the record comes back unchanged.
+        ' Only records holding a colour keyed "colordata1" in the solid layout's field 5 (or a
+        ' linear gradient's first colour) are edited; field 5 records are then set to a solid kind.
+        ' PenColor is updated even when the record comes back unchanged.
         Dim clrKey As String = "''colordata1''"
         Dim clrdata As String = ColorToString(clr, "1")
         Dim ndx As Integer = ColorDataIndex(str, clrKey)
-        If ndx >= 0 Then
-            str(1) = warningStr
+        If ndx = 5 OrElse (ndx >= 0 AndAlso str(1) = "penlinear") Then
+            If ndx = 5 Then str(1) = warningStr
             str(ndx) = clrdata
             Return Join(str, ChrW(7))
         End If
