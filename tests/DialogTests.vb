@@ -129,6 +129,74 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Public Sub CustomPaperCancelledLeavesTheCallersPapersAsTheyWere()
+        Dim tl As New TALTELIX.TalteLix With {.CustomPaper = {New PaperSize("(custom)Card", 413, 583)}}
+        WhenShown(Of custompaper)(Sub(f) f.butCancel.PerformClick())
+        Dim frm As New custompaper
+        frm.FormShow(tl)
+        Assert.Equal("(custom)Card", tl.CustomPaper(0).PaperName)
+    End Sub
+
+    <Fact>
+    Public Sub StyleDeletedFromTheOpenedFileBesideTheLibrary()
+        Dim name As String = Guid.NewGuid().ToString("N") & ".ini"
+        Dim tl As New TALTELIX.TalteLix
+        Dim file As String = Path.Combine(tl.tao_DllPath, name)
+        StyleFileSave(file, "S1", "", TalteLixTests.StyleArray("0"))
+        StyleFileSave(file, "S2", "", TalteLixTests.StyleArray("0"))
+        Dim cwd As String = Environment.CurrentDirectory
+        Environment.CurrentDirectory = Path.GetTempPath()
+        Try
+            WhenShown(Of taoStyleIni)(Sub(frm)
+                                          frm.txtStyleFileName.Text = name
+                                          frm.cmbIniList.Items.AddRange({"S1", "S2"})
+                                          frm.cmbIniList.SelectedIndex = 0
+                                          frm.butStyleDel.PerformClick()
+                                          frm.cmdCancel.PerformClick()
+                                      End Sub)
+            tl.tao_StyleEdit()
+        Finally
+            Environment.CurrentDirectory = cwd
+        End Try
+        Dim ini As New taoIniProf(file)
+        Assert.Equal("1", ini("Styles", "Count"))
+        Assert.Equal("S2", ini("Styles", "Name0"))
+        IO.File.Delete(file)
+    End Sub
+
+    <Fact>
+    Public Sub StylePickerShownAgainForgetsTheLastPick()
+        Using frm As New frmtaoStyle
+            WhenShown(Of frmtaoStyle)(Sub(f)
+                                          f.cmbIniList.Items.Add("S1")
+                                          f.cmbIniList.SelectedIndex = 0
+                                          f.butOK.PerformClick()
+                                      End Sub)
+            frm.FormShow()
+            Assert.Equal("#S1", frm.StyleName)
+            WhenShown(Of frmtaoStyle)(Sub(f) f.butOK.PerformClick())
+            frm.FormShow()
+            Assert.Equal("#", frm.StyleName)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BlockListPlaceholderIsNoBlockAndValuesOutOfRangeAreErrors()
+        Dim frm As New taoBlockData
+        Dim okEnabled As Boolean = True
+        WhenShown(Of taoBlockData)(Sub(f)
+                                       f.RadioButton1.Checked = True
+                                       f.butProgSave.PerformClick()
+                                       okEnabled = f.butOK.Enabled
+                                       f.butCancel.PerformClick()
+                                   End Sub)
+        frm.FormShow(New TALTELIX.TalteLix)
+        Assert.False(okEnabled)
+        Assert.Equal("", frm.BlockName)
+        Assert.False(New clstaoerror().ValueCheck(0.5F, 1.0F, 10.0F, -1.0F, "幅"))
+    End Sub
+
+    <Fact>
     Public Sub BlockDataShowsAFileBlockAndHandsItBack()
         Dim file As String = TempFile(".blk")
         Dim ini As New taoIniProf

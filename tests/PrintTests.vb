@@ -136,15 +136,28 @@ Public Class PrintTests
         tl.tao_Line(1, 2, 3, 4)
         tl.tao_NewPage()
         tl.tao_Rectangle(5, 6, 7, 8)
-        Dim first As String = "", second As String = ""
+        Dim first As String = "", second As String = "", third As String = ""
+        Dim err As Exception = Nothing
         WhenShown(Of codedebug)(Sub(f)
                                     first = f.TextBox1.Text
                                     f.Button4.PerformClick()
                                     second = f.TextBox1.Text
+                                    ' A cleared page box: the previous and next buttons still page.
+                                    Try
+                                        f.TextBox2.Text = ""
+                                        f.Button3.PerformClick()
+                                        f.TextBox2.Text = ""
+                                        f.Button4.PerformClick()
+                                        third = f.TextBox1.Text
+                                    Catch ex As Exception
+                                        err = ex
+                                    End Try
                                     f.Button1.PerformClick()
                                 End Sub)
         tl.tao_PageDataShow()
         Assert.StartsWith("line" & ChrW(1) & "1", first)
         Assert.StartsWith("rect" & ChrW(1) & "5", second)
+        Assert.Null(err)
+        Assert.Equal(first, third)
     End Sub
 End Class

@@ -149,10 +149,13 @@ Partial Class taoBlockData
             'なら新規ファイル
             ptaofile = m_talteLix.taoGetSaveAsFileName("", _
                 "新規ブロックデータファイルの取得", m_blockdatafilter, 1, "")
-            txtFileName.Text = m_taoFile.RelativeFileName(m_mymath, ptaofile)
+            If ptaofile <> "" Then txtFileName.Text = m_taoFile.RelativeFileName(m_mymath, ptaofile)
 
             If ptaofile <> "" Then
                 m_taoIniProf.GetIniString(m_blockdatafilesection, m_blockdatafiletag, m_blockdatafilekey, ptaofile)
+                ' A new file starts with an empty block list, ready for the blocks saved into it.
+                cmbFileBlock.Items.Clear()
+                cmbFileBlock.Enabled = True
             End If
         Else
             'なら既存ファイル
@@ -411,9 +414,10 @@ Partial Class taoBlockData
         Dim progblockname As String = ""
         Select Case True
             Case RadioButton1.Checked
-                progblockname = cmbBlock.Text
+                ' A disabled list shows only its placeholder, which names no block.
+                If cmbBlock.Enabled Then progblockname = cmbBlock.Text
             Case RadioButton2.Checked
-                progblockname = cmbFileBlock.Text
+                If cmbFileBlock.Enabled Then progblockname = cmbFileBlock.Text
                 If progblockname <> "" Then
                     Dim filename As String = Trim(txtFileName.Text)
                     filename = m_taoFile.Relative2AbsolutePath(m_mymath, filename)

@@ -66,7 +66,7 @@ Partial Friend Class clstaoerror
     End Function
     Friend Function ValueCheck(ByVal CheckValue As Single, ByVal MinValue As Single, ByVal MaxValue As Single, ByVal NoValue As Single, ByVal Title As String) As Boolean
         Dim s As String = "{0} の入力値は {1} です。{2}"
-        Dim t As String
+        Dim t As String = ""
 
         If Not IsNumeric(CheckValue) Then
             t = String.Format(s, Title, CheckValue, " 数値を入力ください。")
@@ -84,7 +84,7 @@ Partial Friend Class clstaoerror
             t = String.Format(s, Title, CheckValue, " は許されません。")
             Errmsg(t)
         End If
-        Return True
+        Return (t = "")
     End Function
     ''' <summary>
     ''' Fatal counts 10 and ordinary 1: 0 none, 1 ordinary only, 10 fatal only, 11 both.

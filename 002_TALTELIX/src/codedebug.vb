@@ -35,15 +35,15 @@ Partial Public Class codedebug
     End Sub
 
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
-        Dim PageNo As Integer = CInt(TextBox2.Text) - 1
-        If PageNo = 0 Then
+        Dim PageNo As Integer = CInt(Val(TextBox2.Text)) - 1
+        If PageNo <= 0 Then
             PageNo = 1
         End If
         TextBox2.Text = PageNo
     End Sub
 
     Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
-        Dim PageNo As Integer = CInt(TextBox2.Text) + 1
+        Dim PageNo As Integer = CInt(Val(TextBox2.Text)) + 1
         ' Paging stops at PageCount, not at the array length; TextChanged ignores pages past the
         ' data.
         If PageNo > m_pageCount Then

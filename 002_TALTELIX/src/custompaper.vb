@@ -30,7 +30,7 @@ Public Class custompaper
 		m_count = m_TalteLix.m_custompaper.Length
 		If m_count > 0 Then
 			' This shares the caller's array, so stripping "(custom)" renames the caller's
-			' PaperSize objects as well.
+			' PaperSize objects as well, until the dialog closes.
 			m_paper = m_TalteLix.m_custompaper
 			For idx = 0 To m_count - 1
 				wk_name = m_paper(idx).PaperName
@@ -44,6 +44,10 @@ Public Class custompaper
 		Call CustomPaperSet()
 		butOK.Enabled = m_count > 0
 		Me.ShowDialog()
+		' Closing without OK leaves SaveData unrun, so the caller's papers get their marker back here.
+		For Each wk_papper In m_TalteLix.m_custompaper
+			If wk_papper.PaperName.IndexOf("(custom)") < 0 Then wk_papper.PaperName = "(custom)" + wk_papper.PaperName
+		Next
 
 	End Sub
 	Private Sub CustomPaperSet()

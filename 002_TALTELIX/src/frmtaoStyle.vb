@@ -25,6 +25,8 @@ Public Class frmtaoStyle
         m_cfile = New taoFile()
         m_stylename = ""
         m_file = ""
+        cmbIniList.Items.Clear()
+        txtFileName.Text = ""
         Return Me.ShowDialog()
     End Function
     ''' <summary>

@@ -355,17 +355,18 @@ Partial Friend Class talteLixer
     ''' without a Return, so the result is the Boolean default, False.
     ''' </summary>
     Friend Function GetPrinterOffLine(ByVal PrinterName As String) As Boolean
-        Dim query As New ManagementObjectSearcher("Select * from Win32_Printer")
-        For Each printer As ManagementObject In query.Get()
-            Dim name As String = (printer("Name")).ToString()
-            If PrinterName.Equals(name, StringComparison.OrdinalIgnoreCase) Then
-                If CBool((printer("WorkOffline"))) = True Then
-                    Return False
-                Else
-                    Return True
+        Using query As New ManagementObjectSearcher("Select * from Win32_Printer"), printers As ManagementObjectCollection = query.Get()
+            For Each printer As ManagementObject In printers
+                Dim name As String = (printer("Name")).ToString()
+                If PrinterName.Equals(name, StringComparison.OrdinalIgnoreCase) Then
+                    If CBool((printer("WorkOffline"))) = True Then
+                        Return False
+                    Else
+                        Return True
+                    End If
                 End If
-            End If
-        Next
+            Next
+        End Using
     End Function
 
     ''' <summary>

@@ -797,6 +797,7 @@ Friend Class taoStyleIni
         '*** スタイル数
         Dim exccnt As Integer = CInt(Val(cini("Styles", "Count")))
         cmbIniList.Items.Clear()
+        cmbIniList.Enabled = True
         For i As Integer = 0 To exccnt - 1
             Dim stylename As String = cini("Styles", "Name" & CStr(i))
             If stylename <> "" Then Me.cmbIniList.Items.Add(stylename)
@@ -828,6 +829,7 @@ Friend Class taoStyleIni
     End Sub
     Private Sub cmdFileOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFileOpen.Click
         Dim fname As String = StyleFileOpen(m_dir, chkNewFile.Checked)
+        If fname = "" Then Exit Sub
         Me.txtFileName.Text = cfile.RelativeFileName(m_dir, fname)
         Exit Sub
     End Sub
@@ -930,7 +932,7 @@ Friend Class taoStyleIni
     End Sub
     '*** Style 削除
     Private Sub butStyleDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butStyleDel.Click
-        Dim fname As String = Me.txtStyleFileName.Text
+        Dim fname As String = cfile.Relative2AbsolutePath(Me.m_dir, Me.txtStyleFileName.Text)
         Dim ndx As Integer = Me.cmbIniList.SelectedIndex
         Dim stylename As String = Me.cmbIniList.Text
         Dim cini As New taoIniProf
