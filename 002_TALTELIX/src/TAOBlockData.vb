@@ -149,9 +149,8 @@ Partial Class taoBlockData
             'なら新規ファイル
             ptaofile = m_talteLix.taoGetSaveAsFileName("", _
                 "新規ブロックデータファイルの取得", m_blockdatafilter, 1, "")
-            If ptaofile <> "" Then txtFileName.Text = m_taoFile.RelativeFileName(m_mymath, ptaofile)
-
             If ptaofile <> "" Then
+                txtFileName.Text = m_taoFile.RelativeFileName(m_mymath, ptaofile)
                 m_taoIniProf.GetIniString(m_blockdatafilesection, m_blockdatafiletag, m_blockdatafilekey, ptaofile)
                 ' A new file starts with an empty block list, ready for the blocks saved into it.
                 cmbFileBlock.Items.Clear()
