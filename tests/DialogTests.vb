@@ -193,7 +193,7 @@ Public Class DialogTests
         frm.FormShow(New TALTELIX.TalteLix)
         Assert.False(okEnabled)
         Assert.Equal("", frm.BlockName)
-        Assert.False(New clstaoerror().ValueCheck(0.5F, 1.0F, 10.0F, -1.0F, "幅"))
+        Assert.False(New Clstaoerror().ValueCheck(0.5F, 1.0F, 10.0F, -1.0F, "幅"))
     End Sub
 
     <Fact>

@@ -2,10 +2,10 @@ Imports System.Drawing.Printing
 Imports System.Management
 Imports System.Runtime.InteropServices
 Imports TALTELIX.mdlTalteLix
-Imports TALTELIX.talteLixer
+Imports TALTELIX.TalteLixer
 Imports System.ComponentModel
 
-Partial Friend Class talteLixer
+Partial Friend Class TalteLixer
 
     Private Const PHYSICALOFFSETX As Int32 = 112
     Private Const PHYSICALOFFSETY As Int32 = 113

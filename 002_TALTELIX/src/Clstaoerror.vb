@@ -2,7 +2,7 @@
 ''' Collects ordinary and fatal messages separately as CrLf-ended lines until ErrorShow displays
 ''' them.
 ''' </summary>
-Partial Friend Class clstaoerror
+Partial Friend Class Clstaoerror
     Private m_errmsg As String
     Private m_fatalerr As String
 
