@@ -13,7 +13,7 @@ Public Class frmcarender
 
         '現在のプリンターにコンボボックスをセットする
         m_prnname = m_taltelix.tao_DefaultPrinter  ' ｱｸｾｽするプリンターをセットする
-        Dim ret As Integer = m_taltelix.talteLixerSet(cmbprinter, ClsPrint.PrinterName) '共通フォームだけ
+        m_taltelix.talteLixerSet(cmbprinter, ClsPrint.PrinterName) '共通フォームだけ
     End Sub
 
     Private Sub frmcarender_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -48,7 +48,7 @@ Public Class frmcarender
 
     Private Sub cmdprint_Click(sender As Object, e As EventArgs) Handles cmdprint.Click
         ' The NumYear range always fits in a Short.
-        Dim yy As Short = CDec(NumYear.Value)
+        Dim yy As Short = NumYear.Value
 
         '年と月を取得する
         m_calender.CheckRaw = chkraw.Checked
@@ -87,7 +87,7 @@ Public Class frmcarender
         ' while it is still Nothing.
         If m_calender Is Nothing Then
         Else
-            Dim yy As Integer = CDec(NumYear.Value)
+            Dim yy As Integer = NumYear.Value
             lblwareki.Text = m_calender.WarekiYearName(yy)
         End If
     End Sub

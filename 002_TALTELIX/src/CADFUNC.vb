@@ -596,7 +596,7 @@ Module CADFUNC
     ''' and index 0 is unused. Type 1 clears X, 2 clears Y and 3 clears Z, so type 3 maps
     ''' (2,5,7,1) to (2,5,0,1). Any other type produces all zeros.
     ''' </summary>
-    Public Sub ParaProjection(ByRef ProjectionType As Short, ByRef orgData As [Single](,), ByRef ParaData As [Single](,))
+    Public Sub ParaProjection(ByRef ProjectionType As Short, ByRef orgData As Single(,), ByRef ParaData As Single(,))
         '平行投影の計算ルーチン
         '（1）x軸の平行投影を求める
         '（2）Y軸の平行投影を求める

@@ -56,7 +56,7 @@ Public Class ClsColor
         ' same colour.
         Dim rnd As New Random()
         ' Next(255) returns 0 to 254, and the three-argument FromArgb makes the colour opaque.
-        Dim col As Color = Color.FromArgb(rnd.[Next](255), rnd.[Next](255), rnd.[Next](255))
+        Dim col As Color = Color.FromArgb(rnd.Next(255), rnd.Next(255), rnd.Next(255))
         Return col
 
     End Function

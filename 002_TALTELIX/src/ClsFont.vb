@@ -44,8 +44,6 @@ Public Class ClsFont
 
             If mojisize >= 0 Then
 
-                Dim mojistyle As Object = Nothing
-
                 ' Fields are split on '*'. Field 1 is the family, field 2 is the size, and field 3
                 ' is a FontStyle name such as "Bold, Italic" or its number.
                 Dim data() As String = Split(para(mojisize), "'*'")

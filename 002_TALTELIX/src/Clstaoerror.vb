@@ -6,35 +6,33 @@ Partial Friend Class Clstaoerror
     Private m_errmsg As String
     Private m_fatalerr As String
 
-    Public Sub Errmsg(ByVal [msg] As String)
+    Public Sub Errmsg(ByVal msg As String)
         If m_errmsg = "" Then
-            m_errmsg = [msg] + vbCrLf
+            m_errmsg = msg + vbCrLf
         Else
             ' Skipped when the text already occurs anywhere in the collected messages, so repeats
             ' and substrings of earlier messages are added once only.
-            If (m_errmsg.IndexOf([msg]) < 0) Then
-                m_errmsg += [msg] + vbCrLf
+            If (m_errmsg.IndexOf(msg) < 0) Then
+                m_errmsg += msg + vbCrLf
             End If
         End If
     End Sub
-    Public Sub Errmsg(ByVal [msg]() As String)
-        Errmsg(String.Join(" ", [msg]))
+    Public Sub Errmsg(ByVal msg() As String)
+        Errmsg(String.Join(" ", msg))
     End Sub
-    Public Sub Fatalmsg(ByVal [msg] As String)
+    Public Sub Fatalmsg(ByVal msg As String)
         If m_fatalerr <> "" Then
-            If (m_fatalerr.IndexOf([msg]) < 0) Then
-                m_fatalerr += [msg] + vbCrLf
+            If (m_fatalerr.IndexOf(msg) < 0) Then
+                m_fatalerr += msg + vbCrLf
             End If
         Else
-            m_fatalerr = [msg] + vbCrLf
+            m_fatalerr = msg + vbCrLf
         End If
     End Sub
-    Public Sub Fatalmsg(ByVal [msg]() As String)
-        Fatalmsg(String.Join(" ", [msg]))
+    Public Sub Fatalmsg(ByVal msg() As String)
+        Fatalmsg(String.Join(" ", msg))
     End Sub
     Public Sub New()
-        m_errmsg = ""
-        m_fatalerr = ""
         m_errmsg = ""
         m_fatalerr = ""
     End Sub

@@ -51,8 +51,6 @@ Public Class custompaper
 
 	End Sub
 	Private Sub CustomPaperSet()
-		Dim idx As Integer
-
 		With cmbCustomPaper
 			.Items.Clear()
 
