@@ -20,27 +20,27 @@ Public Class ClsColor
         If ColorData.IndexOf(Chr(6)) >= 0 Then
             data = Split(ColorData, Chr(6))
 
-            Dim F_i_tmp As Integer = taltelixcommon.pfPara2ColorDataIndex(data, "")
-            If F_i_tmp >= 0 Then
-                ColorValue = data(F_i_tmp)
+            Dim ndx As Integer = taltelixcommon.pfPara2ColorDataIndex(data, "")
+            If ndx >= 0 Then
+                ColorValue = data(ndx)
                 data = Split(ColorValue, "'*'")
             End If
         Else
             data = Split(ColorData, "'*'")
         End If
 
-        Dim int_r, int_g, int_b, int_a As Integer
+        Dim int_a, int_r, int_g, int_b As Integer
 
         ' Field 0 is skipped. Fields 1 to 4 must be integers from 0 to 255. Otherwise CInt or
         ' FromArgb throws, and fewer than five fields throws an index error.
-        int_r = CInt(data(1))
-        int_g = CInt(data(2))
-        int_b = CInt(data(3))
-        int_a = CInt(data(4))
+        int_a = CInt(data(1))
+        int_r = CInt(data(2))
+        int_g = CInt(data(3))
+        int_b = CInt(data(4))
 
         Dim colr As System.Drawing.Color
         ' The four-argument FromArgb takes alpha first, then red, green and blue.
-        colr = Color.FromArgb(int_r, int_g, int_b, int_a)
+        colr = Color.FromArgb(int_a, int_r, int_g, int_b)
         Return colr
 
     End Function

@@ -35,18 +35,18 @@ Public Class ClsFont
     ''' <returns></returns>
     Public Function Para2Font(ByVal para() As String) As Drawing.Font
         Try
-            Dim mojisize As Integer
+            Dim ndx As Integer
             Dim mojistylei As Integer
 
             ' This is the index of the element tagged ''fontdata''. A negative value means there
             ' is no font setting.
-            mojisize = pfParaFontIndex(para)
+            ndx = pfParaFontIndex(para)
 
-            If mojisize >= 0 Then
+            If ndx >= 0 Then
 
                 ' Fields are split on '*'. Field 1 is the family, field 2 is the size, and field 3
                 ' is a FontStyle name such as "Bold, Italic" or its number.
-                Dim data() As String = Split(para(mojisize), "'*'")
+                Dim data() As String = Split(para(ndx), "'*'")
 
                 Dim familyName As String
                 Dim fontSize As Single

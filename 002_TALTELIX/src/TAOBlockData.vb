@@ -25,7 +25,7 @@ Partial Class taoBlockData
 
     'ブロックデータ区切り文字
     Private Const PARA_SEP As Char = Chr(&H1)
-    Private Const SEP_SEMICRON As Char = Chr(&H4)
+    Private Const LINE_SEP As Char = Chr(&H4)
     Private Const BLK_SEP As Char = Chr(&H5)
 
     Private m_blocklist() As String = {}
@@ -183,9 +183,9 @@ Partial Class taoBlockData
 
     Private Function MakeSaveData(ByVal data As String) As String
         ' After the chain, commas and any existing PARA_SEP both end as BLK_SEP, and CRLF ends as
-        ' SEP_SEMICRON. For example, "a,b" CRLF "c" becomes "a" & BLK_SEP & "b" & SEP_SEMICRON &
+        ' LINE_SEP. For example, "a,b" CRLF "c" becomes "a" & BLK_SEP & "b" & LINE_SEP &
         ' "c".
-        Return data.Replace(vbCrLf, SEP_SEMICRON).Replace(",", PARA_SEP).Replace(PARA_SEP, BLK_SEP)
+        Return data.Replace(vbCrLf, LINE_SEP).Replace(",", PARA_SEP).Replace(PARA_SEP, BLK_SEP)
     End Function
 
     ''' <summary>
